@@ -204,9 +204,9 @@ Public Class frmDescargaCAPCHA
     Public Function Base64ToImagen(base64Code As String) As Image
         Dim imageBytes() As Byte = System.Convert.FromBase64String(base64Code)
         Dim ms = New MemoryStream(imageBytes, 0, imageBytes.Length)
-        Dim image = Image.FromStream(ms, True)
+        Dim imagen = Image.FromStream(ms, True)
 
-        Return image
+        Return imagen
     End Function
 
     Private Sub FiltrarEMITIDOS(ByVal Anio As Integer,

@@ -22,6 +22,9 @@ Public Class frmConfigEmpresa
                 txtDirCER.Text = Fiel_Cer
                 txtDirKey.Text = Fiel_Key
                 txtPassKey.Text = Fiel_Password
+                ' Guardar valida la e.firma con las rutas de DirCSD/DirKEY, como tras elegir los archivos.
+                DirCSD = Fiel_Cer
+                DirKEY = Fiel_Key
             End If
         Else
             MessageBox.Show("No se pudo conectar con el servidor de datos.", APPname,

@@ -42,7 +42,7 @@ Module modConexion
                     .Servidor = modVariables.ServidorMySQL.ToString.Trim
                     .NombreCatalogo = "valritra"
                     With .CredencialesInicioSesion
-                        .Contraseña = "<password>"
+                        .Contraseña = modVariables.ContraseñaMySQL.ToString.Trim
                         .InicioSesion = modVariables.SesionMySQL.ToString.Trim
                         ' An empty or non-numeric port falls back to 3306, the usual MySQL port.
                         If modVariables.PuertoMySQL.ToString.Trim = "" Then

@@ -76,7 +76,7 @@ Module modFunciones
     ''' </summary>
     Public Sub GuardarSolicitud(idPaquete As String, descargaResponse As String)
         Dim APPpath = Application.StartupPath & "/Peticiones/"
-        APPpath = Zenvovia_STD.Directorio_Entrega & "\"
+        APPpath = Zenvovia_STD.Directorio_Entrega & Path.DirectorySeparatorChar
 
         Dim base64string As String = descargaResponse
         Dim bytes() = Convert.FromBase64String(base64string)

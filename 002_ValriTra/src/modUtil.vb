@@ -109,9 +109,8 @@ Module modUtil
         '(2) Importe un certificado a partir de un archivo CER o PFX.
 
         Try
-            Dim cert As New X509Certificate2()
             Dim buffer As Byte() = System.IO.File.ReadAllBytes(cer)
-            cert.Import(buffer)
+            Dim cert As New X509Certificate2(buffer)
 
             '(4) Examine el contenido del certificado importado.
             Dim wSubject As String = cert.Subject
@@ -436,7 +435,7 @@ Module modUtil
     'Parametros de Salida  : Cadena origen menos los caracteres deseados
     Public Function QuitaChars(wcadenamio As String, wAllowedChr As String) As String
         Dim strResult As String = ""
-        Dim secStr As New Security.SecureString()
+        Dim secStr As New System.Security.SecureString()
         secStr.Clear()
         ' An empty source string or an empty allowed set returns "". The result is trimmed.
         If wcadenamio = "" Or wAllowedChr = "" Then

@@ -67,10 +67,10 @@ Module modVariables
     'PARA MANEJO DE ARCHIVOS DE SISTEMA
     Public DirPFX As String = Application.StartupPath & "\temp\cerAutenticado.pfx"
     ''' <summary>
-    ''' Ends with a backslash. ValidarCSD deletes this whole folder recursively, so nothing meant to
+    ''' Ends with the OS separator. ValidarCSD deletes this whole folder recursively, so nothing meant to
     ''' persist should be kept in it.
     ''' </summary>
-    Public Dirtemp As String = Application.StartupPath & "\temp\"
+    Public Dirtemp As String = IO.Path.Combine(Application.StartupPath, "temp") & IO.Path.DirectorySeparatorChar
     Public DirDescarga As String = Application.StartupPath & "\Peticiones\"
 
 

@@ -735,6 +735,7 @@ Public Class ADONet
             If aa(0) = "dd" Then nFecha &= bb(0) & Dtf.DateSeparator Else If aa(0) = "MM" Then nFecha &= bb(1) & Dtf.DateSeparator Else nFecha &= bb(2) & Dtf.DateSeparator
             If aa(1) = "dd" Then nFecha &= bb(0) & Dtf.DateSeparator Else If aa(1) = "MM" Then nFecha &= bb(1) & Dtf.DateSeparator Else nFecha &= bb(2) & Dtf.DateSeparator
             If aa(2) = "dd" Then nFecha &= bb(0) Else If aa(2) = "MM" Then nFecha &= bb(1) Else nFecha &= bb(2)
+            Fecha = nFecha
         End If
         ' Text shorter than 13 characters is taken to have no time part. A "dd/MM/yyyy" value,
         ' 10 characters long, becomes "dd/MM/yyyy 00:00:00".

@@ -9,8 +9,8 @@ Public Class Solicitud
         ' The SOAP action ends with modVariables.TipoConsulta, so that value must be set before
         ' this object is built; changing it later leaves the action unchanged. With "Emitidos" the
         ' action ends in SolicitaDescargaEmitidos.
-        MyBase.New("https://cfdidescargamasivasolicitud.clouda.sat.gob.mx/SolicitaDescargaService.svc",
-                   "http://DescargaMasivaTerceros.sat.gob.mx/ISolicitaDescargaService/SolicitaDescarga" & modVariables.TipoConsulta)
+        MyBase.New(modVariables.urlSolicitud,
+                   modVariables.urlSolicitudAction & modVariables.TipoConsulta)
     End Sub
 
 
@@ -107,20 +107,23 @@ Public Class Solicitud
     ''' <param name="xmlDoc">Respuesta del Servicio de Solicitud</param>
     ''' <returns>Devuelve el ID de la Solicitud generada</returns>
     Public Overrides Function GetResult(ByVal xmlDoc As XmlDocument) As String
-        ' Returns the uppercased IdSolicitud when CodEstatus is 5000, otherwise the service's
-        ' Mensaje. A missing attribute sends control to the handler. If the Result node itself is
-        ' missing, the handler's own lookup fails too, and that exception propagates instead.
+        ' Returns the uppercased IdSolicitud when CodEstatus is 5000, otherwise Nothing; the code
+        ' and message are left in modVariables.CodEstatus and Mensaje. A missing attribute sends
+        ' control to the handler. If the Result node itself is missing, the handler's own lookup
+        ' fails too, and that exception propagates instead.
         Try
             'Obtienes los Atributos del Nodo SolicitaDescargaResult
             Dim cod_estatus As String = xmlDoc.GetElementsByTagName("SolicitaDescarga" & modVariables.TipoConsulta & "Result")(0).Attributes("CodEstatus").Value 'Cod_Estatus del Nodo SolicitaDescargaResult
             Dim mensaje As String = xmlDoc.GetElementsByTagName("SolicitaDescarga" & modVariables.TipoConsulta & "Result")(0).Attributes("Mensaje").Value 'Mensaje del Nodo SolicitaDescargaResult
+            modVariables.CodEstatus = cod_estatus
+            modVariables.Mensaje = mensaje
 
             'Verificas si el CodEstatus es 5000 para capturar el ID de la solicitud
             If cod_estatus = "5000" Then
                 Dim idSolicitud As String = xmlDoc.GetElementsByTagName("SolicitaDescarga" & modVariables.TipoConsulta & "Result")(0).Attributes("IdSolicitud").Value 'Id de Solcitud
                 Return UCase(idSolicitud)
             ElseIf cod_estatus <> "5000" Then
-                Return mensaje
+                Return Nothing
             End If
         Catch ex As Exception
             Dim ms As String = xmlDoc.GetElementsByTagName("SolicitaDescarga" & modVariables.TipoConsulta & "Result")(0).Attributes("Mensaje").Value 'Mensaje del Nodo SolicitaDescargaResult

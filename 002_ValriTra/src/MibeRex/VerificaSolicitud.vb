@@ -8,8 +8,8 @@ Public Class VerificaSolicitud
 
     Public Sub New()
         ' Unlike Solicitud, the SOAP action here is fixed and does not depend on TipoConsulta.
-        MyBase.New("https://cfdidescargamasivasolicitud.clouda.sat.gob.mx/VerificaSolicitudDescargaService.svc",
-                   "http://DescargaMasivaTerceros.sat.gob.mx/IVerificaSolicitudDescargaService/VerificaSolicitudDescarga")
+        MyBase.New(modVariables.urlVerificarSolicitud,
+                   modVariables.urlVerificarSolicitudAction)
     End Sub
 
     ''' <summary>
