@@ -11,8 +11,8 @@ Public Class frmMenu
 
     Private Sub frmMenu_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Closing the menu ends the whole application, so no other open form keeps the process
-        ' running.
-        Application.Exit()
+        ' running. A close that Application.Exit itself started needs no second call.
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
     Private Sub frmMenu_Load(sender As Object, e As EventArgs) Handles MyBase.Load

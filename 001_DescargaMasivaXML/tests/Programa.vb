@@ -1,0 +1,43 @@
+Imports DescargaMasivaXML
+
+''' <summary>
+''' Paths of the repository and the built program, and the program started as its users start it:
+''' one argument holding the 13 "|" fields, encoded the way frmLogin_Load decodes them.
+''' </summary>
+Module Programa
+    Public ReadOnly Property RepoDir As String
+        Get
+            Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+            While Not Directory.Exists(Path.Combine(dir, "stubs"))
+                dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar))
+            End While
+            Return dir
+        End Get
+    End Property
+
+    ''' <summary>Starts the built program (its folder holds the wininet stand-in) with the fields given.</summary>
+    Public Function Iniciar(ByVal campos As String) As Process
+        Dim exe As String = Path.Combine(RepoDir, "001_DescargaMasivaXML", "src", "bin", "Debug", "net48", "DescargaMasivaXML.exe")
+        Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}""", exe, CodificaNIP_Password(Str_Rev(campos)))) With {.UseShellExecute = False}
+        info.EnvironmentVariables("MONO_IOMAP") = "all"
+        Return Process.Start(info)
+    End Function
+
+    ''' <summary>Id of the first X window whose name matches the pattern, or "" after the timeout.</summary>
+    Public Function Ventana(ByVal patron As String, Optional ByVal segundos As Integer = 30) As String
+        Dim limite As Date = Now.AddSeconds(segundos)
+        Do
+            Dim id As String = Xdotool("search --name """ & patron & """").Split(ChrW(10)).First().Trim()
+            If id <> "" OrElse Now > limite Then Return id
+            Threading.Thread.Sleep(500)
+        Loop
+    End Function
+
+    Public Function Xdotool(ByVal argumentos As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim salida As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return salida
+        End Using
+    End Function
+End Module
