@@ -7,8 +7,10 @@
 set -e
 top=$(cd "$(dirname "$0")/.." && pwd); here=$top/002_ValriTra; bin=$here/src/bin/Debug/net48
 port=${SAT_PORT:-8787}; stub=$top/stubs/SatStub
-[ $# -gt 0 ] || set -- AAA010101AAA "Empresa Demo" 2026-01-01 2026-03-31 "$HOME/ValriTra/Descargas" "$HOME/ValriTra/Bitacora" \
-  "$here/tests/data/fiel.cer" "$here/tests/data/fiel.key" 12345678a MANUAL 8.0
+if [ $# -eq 0 ]; then  # the demo works on a copy of the test e.firma (Guardar writes the PFX beside the .cer)
+  d=$HOME/ValriTra; mkdir -p "$d"; cp "$here"/tests/data/fiel.cer "$here"/tests/data/fiel.key "$d"/
+  set -- AAA010101AAA "Empresa Demo" 2026-01-01 2026-03-31 "$d/Descargas" "$d/Bitacora" "$d/fiel.cer" "$d/fiel.key" 12345678a MANUAL 8.0
+fi
 [ -f "$bin/ValriTra.exe" ] && [ -f "$stub/bin/Debug/net48/SatStub.exe" ] || dotnet build "$top/Cfdi.slnx" -nologo -v q
 bash "$top/.ci/services" >/dev/null
 if ! (: <>/dev/tcp/127.0.0.1/$port) 2>/dev/null; then

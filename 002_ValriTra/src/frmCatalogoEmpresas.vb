@@ -63,10 +63,10 @@ Public Class frmCatalogoEmpresas
                 ' With AutoGenerateColumns off, only the three designer columns show, bound by the
                 ' tb_empresas column names below.
                 dgvEmpresas.AutoGenerateColumns = False
-                dgvEmpresas.DataSource = DataSet.Tables(0)
                 dgvEmpresas.Columns("Column1").DataPropertyName = "id_empresa"
                 dgvEmpresas.Columns("Column2").DataPropertyName = "rfc"
                 dgvEmpresas.Columns("Column3").DataPropertyName = "razon_social"
+                dgvEmpresas.DataSource = DataSet.Tables(0)
                 dgvEmpresas.Refresh()
             End If
         Catch ex As Exception

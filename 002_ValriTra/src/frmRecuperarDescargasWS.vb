@@ -388,7 +388,13 @@ Public Class frmRecuperarDescargasWS
     End Sub
 
     Private Sub btnAbrirDirDescargas_Click(sender As Object, e As EventArgs) Handles btnAbrirDirDescargas.Click
-        Process.Start(Zenvovia_STD.Directorio_Entrega)
+        ' Mono (6.6 y posteriores) no entrega una carpeta al abridor del escritorio con
+        ' Process.Start(ruta): fuera de Windows se le pasa a xdg-open, con separadores "/".
+        If IO.Path.DirectorySeparatorChar = "/"c Then
+            Process.Start("xdg-open", """" & Zenvovia_STD.Directorio_Entrega.Replace("\", "/") & """")
+        Else
+            Process.Start(Zenvovia_STD.Directorio_Entrega)
+        End If
     End Sub
 
     Private Sub dgvSolicitudes_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvSolicitudes.CellContentClick
@@ -420,6 +426,8 @@ Public Class frmRecuperarDescargasWS
             ' current cell here is what makes it verify row i.
             dgvSolicitudes.CurrentCell = dgvSolicitudes.Item(0, i)
             btnVerificarSolicitud.PerformClick()
+            ' Tras un borrado la fila siguiente ocupa el lugar i, así que se vuelve a él.
+            If Zenvovia_STD.VerificarTodoSolicitudBorrada Then i = i - 1
             Zenvovia_STD.VerificarTodoSolicitudBorrada = False
         Next
         Cursor = Cursors.Default

@@ -14,7 +14,6 @@ Public Class CsdTests
                                        Next
                                    End Sub
             reloj.Start()
-            OpenSSLJuntoAlPrograma()
             modVariables.DirKEY = Path.Combine(dir, key)
             ValidarCSDSinDialogo = ValidarCSD(Path.Combine(dir, "fiel.cer"), modVariables.DirKEY, pass)
         End Using

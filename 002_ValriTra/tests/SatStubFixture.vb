@@ -83,18 +83,6 @@ Public Module DatosPrueba
         Return destino
     End Function
 
-    ''' <summary>
-    ''' ValidarCSD runs OpenSSL from Application.StartupPath, which under xunit is the runner's
-    ''' folder: put there the stand-in that the build placed beside the program.
-    ''' </summary>
-    Public Sub OpenSSLJuntoAlPrograma()
-        For Each rel As String In {Path.Combine("OpenSSL", "Openssl.exe"), Path.Combine("OPENSSL", "openssl")}
-            Dim destino As String = Path.Combine(Application.StartupPath, rel)
-            Directory.CreateDirectory(Path.GetDirectoryName(destino))
-            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, rel), destino, True)
-        Next
-    End Sub
-
     ''' <summary>PFX (password 12345678a) of tests/data/nombre.cer + .key, built by UtilsWsSat.GeneraPFXChk.</summary>
     Public Function Pfx(ByVal nombre As String) As Byte()
         Dim dir As String = CopiaDatos()
