@@ -1,5 +1,3 @@
-Imports DescargaMasivaXML
-
 ''' <summary>
 ''' Paths of the repository and the built program, and the program started as its users start it:
 ''' one argument holding the 13 "|" fields, encoded the way frmLogin_Load decodes them.

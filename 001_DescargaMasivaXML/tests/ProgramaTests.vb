@@ -1,7 +1,3 @@
-Imports DescargaMasivaXML
-Imports System.Net
-Imports System.Net.Sockets
-
 Public Class ProgramaTests
     Private Const Campos As String = "aaa010101aaa|clave|2026-01-01|2026-01-31|{0}|{0}|0|CIEC||||1|6.0"
 

@@ -1,5 +1,3 @@
-Imports DescargaMasivaXML
-
 ''' <summary>The rules frmLogin_Load rests on to read its 13 fields (Zenvovia_STD).</summary>
 Public Class ReglasTests
     <Fact>

@@ -1,5 +1,3 @@
-Imports System.Security.Cryptography.X509Certificates
-
 Public Class CsdTests
 
     ' ValidarCSD refuses through a MessageBox. A WinForms timer on the test's thread ticks inside

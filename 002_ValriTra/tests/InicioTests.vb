@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 ' The program started as its users start it: mono ValriTra.exe "<encoded parameters>", its settings
 ' read from ValriTra.exe.config with the SAT URLs pointed at stubs/SatStub.
 Public Class InicioTests

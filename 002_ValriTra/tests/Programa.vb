@@ -1,5 +1,3 @@
-Imports MySql.Data.MySqlClient
-
 ''' <summary>
 ''' Helpers of the program's tests: the valritra database on MariaDB (.ci/services), the test
 ''' company, the program's start parameters, and the message boxes the program shows.

@@ -1,7 +1,3 @@
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Threading
-
 ''' <summary>
 ''' Starts stubs/SatStub (built with the solution) on a free port of 127.0.0.1 over
 ''' stubs/SatStub/data and points modVariables' four SAT service URLs at it; stops it at the end.
@@ -22,7 +18,7 @@ Public Class SatStubFixture
         Dim stub As String = Path.Combine(DatosPrueba.RepoDir, "stubs", "SatStub")
         Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""", Path.Combine(stub, "bin", "Debug", "net48", "SatStub.exe"), puerto, Path.Combine(stub, "data"))) With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
-        Dim listo As New ManualResetEventSlim()
+        Dim listo As New Threading.ManualResetEventSlim()
         Dim url As String = Nothing
         proceso = New Process With {.StartInfo = info}
         AddHandler proceso.OutputDataReceived, Sub(s, e)

@@ -1,5 +1,3 @@
-Imports System.Security.Cryptography.X509Certificates
-
 ' MibeRex's SAT requests as modFunciones joins them, against stubs/SatStub.
 Public Class ServiciosSatTests
     Implements IClassFixture(Of SatStubFixture)

@@ -1,5 +1,3 @@
-Imports System.Security.Cryptography.X509Certificates
-
 ' The program's jobs through its own forms and handlers (buttons pressed with PerformClick), on
 ' MariaDB and stubs/SatStub; message boxes are answered by Dialogos.
 Public Class TrabajosTests

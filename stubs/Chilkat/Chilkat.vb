@@ -2,12 +2,6 @@
 ' commercial and not served. This is not the vendor's code: it holds only the members that
 ' ValriTra's MibeRex.UtilsWsSat calls, written from those callers, doing the work on
 ' BouncyCastle (Portable.BouncyCastle).
-Imports System.IO
-Imports Org.BouncyCastle.Crypto
-Imports Org.BouncyCastle.Crypto.Parameters
-Imports Org.BouncyCastle.Pkcs
-Imports Org.BouncyCastle.Security
-Imports Org.BouncyCastle.X509
 
 ''' <summary>A DER or PEM X.509 certificate, optionally with its private key.</summary>
 Public Class Cert

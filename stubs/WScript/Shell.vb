@@ -1,8 +1,6 @@
 ' Stand-in for Windows Script Host's WScript.Shell COM object, which exists only on Windows.
 ' This is not the vendor's code: it holds only the Run method ValriTra calls through
 ' CreateObject("WScript.Shell"), written from that caller.
-Imports System.Runtime.InteropServices
-Imports System.Text
 
 <ComVisible(True), ProgId("WScript.Shell")>
 Public Class Shell

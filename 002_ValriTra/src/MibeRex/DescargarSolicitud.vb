@@ -1,6 +1,3 @@
-Imports System.Security.Cryptography.X509Certificates
-Imports System.Xml
-
 Namespace MibeRex
 Public Class DescargarSolicitud
     Inherits SoapRequestBase

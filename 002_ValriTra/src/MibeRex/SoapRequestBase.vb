@@ -1,10 +1,3 @@
-Imports System.IO
-Imports System.Net
-Imports System.Security.Cryptography
-Imports System.Security.Cryptography.X509Certificates
-Imports System.Text
-Imports System.Xml
-
 Namespace MibeRex
 ''' <summary>
 ''' Base de las peticiones SOAP a los servicios de descarga masiva: guarda la direccion y la
