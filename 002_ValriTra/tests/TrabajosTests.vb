@@ -206,6 +206,28 @@ Public Class TrabajosTests
         Assert.Equal(2, Directory.GetFiles(entrega, "*_01.zip").Length)
     End Sub
 
+    ' The folder goes to the desktop's opener: an xdg-open first on PATH keeps what it was given.
+    <Fact>
+    Public Sub AbrirDirectorioEntregaLoPasaAlAbridor()
+        EmpresaDePrueba()
+        Dim entrega As String = AbrirEmpresa()
+        Dim bin As String = DatosPrueba.CopiaDatos(), recibido As String = Path.Combine(bin, "recibido")
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & recibido & """" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(bin, "xdg-open") & """").WaitForExit()
+        Dim path0 As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & path0)
+        Try
+            Descargas().btnAbrirDirDescargas.PerformClick()
+            Dim limite As Date = Now.AddSeconds(10)
+            While Not File.Exists(recibido) AndAlso Now < limite
+                Threading.Thread.Sleep(100)
+            End While
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path0)
+        End Try
+        Assert.Equal(entrega, File.ReadAllText(recibido).Trim())
+    End Sub
+
     ' Leaves the database empty for the next test and for the program.
     Public Sub Dispose() Implements IDisposable.Dispose
         BaseLimpia()
