@@ -17,7 +17,7 @@ if ! (: <>/dev/tcp/127.0.0.1/$port) 2>/dev/null; then
   mono "$stub/bin/Debug/net48/SatStub.exe" "$port" "$stub/data" >/dev/null 2>&1 &
   for i in $(seq 1 30); do (: <>/dev/tcp/127.0.0.1/$port) 2>/dev/null && break; sleep 1; done
 fi
-sed -i "s#https://[a-z.]*\.sat\.gob\.mx/#http://127.0.0.1:$port/#" "$bin/ValriTra.exe.config"
+sed -i -E "s#(key=\"url[A-Za-z]*\" value=\")[a-z]+://[^/]*/#\1http://127.0.0.1:$port/#" "$bin/ValriTra.exe.config"
 mkdir -p "$5"
 campos=""; n=0
 for c in "$@"; do n=$((n + 1)); [ $n -ge 5 ] && [ $n -le 8 ] && c=${c//\//\\}; campos="$campos${campos:+|}$c"; done

@@ -85,8 +85,9 @@ Module modFunciones
             fileStream.Write(bytes, 0, bytes.Length)
         End Using
 
-        ' Runs only after the Using block has written and closed the zip.
-        actualizarDescargado(idPaquete)
+        ' Runs only after the Using block has written and closed the zip. A package id is its
+        ' request's id followed by "_01", so the part before "_" names the request's row.
+        actualizarDescargado(idPaquete.Split("_"c)(0))
     End Sub
 
     Private Function DescomprimirZip(DirZip As String, DirDescomprimir As String) As Boolean

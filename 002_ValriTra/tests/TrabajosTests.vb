@@ -157,6 +157,7 @@ Public Class TrabajosTests
             f.btnDescargar.PerformClick()
             Assert.Equal(1, Directory.GetFiles(entrega, "*_01.zip").Length)
         End Using
+        Assert.Equal(1L, CLng(Sql("SELECT COUNT(*) FROM tb_solicitudes WHERE descargado = 1")))
     End Sub
 
     ' No CFDI in the range: Rechazada; an id SAT does not know: not found. Both are deleted.
