@@ -86,7 +86,7 @@ Module modFunciones
         End Using
 
         ' Runs only after the Using block has written and closed the zip. A package id is its
-        ' request's id followed by "_01", so the part before "_" names the request's row.
+        ' request's id, "_" and its number ("_01"), so the part before "_" names the request's row.
         actualizarDescargado(idPaquete.Split("_"c)(0))
     End Sub
 
