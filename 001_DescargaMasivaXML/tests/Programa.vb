@@ -21,11 +21,11 @@ Module Programa
         Return Process.Start(info)
     End Function
 
-    ''' <summary>Id of the first X window whose name matches the pattern, or "" after the timeout.</summary>
+    ''' <summary>Id of the first mapped X window whose name matches the pattern, or "" after the timeout.</summary>
     Public Function Ventana(ByVal patron As String, Optional ByVal segundos As Integer = 30) As String
         Dim limite As Date = Now.AddSeconds(segundos)
         Do
-            Dim id As String = Xdotool("search --name """ & patron & """").Split(ChrW(10)).First().Trim()
+            Dim id As String = Xdotool("search --onlyvisible --name """ & patron & """").Split(ChrW(10)).First().Trim()
             If id <> "" OrElse Now > limite Then Return id
             Threading.Thread.Sleep(500)
         Loop

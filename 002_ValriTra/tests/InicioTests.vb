@@ -38,7 +38,7 @@ Public Class InicioTests
     End Sub
 
     ' The refusal shows a message box (its window is named ValriTra; closed here with the X display's
-    ' keyboard through xdotool) and ends the program.
+    ' keyboard through xdotool, once it is mapped) and ends the program.
     <Theory>
     <InlineData(10, "8.0")>
     <InlineData(11, "7.0")>
@@ -59,7 +59,7 @@ Public Class InicioTests
     End Sub
 
     Private Shared Function Ventanas() As String()
-        Return Xdotool("search --name ^ValriTra$").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Return Xdotool("search --onlyvisible --name ^ValriTra$").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     Private Shared Function Xdotool(ByVal argumentos As String) As String
