@@ -291,8 +291,12 @@ Module ModADOcommon
             ' hacer el commit de la transaccion
             myTransaction.Commit()
         Catch ex As Exception
-            ' cancelar la transaccion en caso de cualquier excepción
-            myTransaction.Rollback()
+            ' cancelar la transaccion en caso de cualquier excepción; si BDDExecuteNonQueryTRANS ya
+            ' la revirtió, el segundo Rollback falla y se informa el error del Commit.
+            Try
+                myTransaction.Rollback()
+            Catch
+            End Try
             Throw New Exception("ModADO::FinalizarTransaction():" & vbNewLine & ex.Message)
         Finally
             myConnection.Close()
@@ -394,6 +398,7 @@ Module ModADOcommon
                             ' No queremos que lancen la input box en el código
                             ' si se produce un error. Mejor decidirlo por código.
                             AñadirLogQuery("SUCCESS#ModADOcommon::BDDExecuteNonQuery(miSQL='" & arrayExplSQL(totalTablas) & "')")
+                            If myConnection IsNot Nothing Then myConnection.Close()
                             ' Tables filled by earlier statements are lost with the exception,
                             ' because the DataSet is not returned on failure.
                             Throw New Exception("ModADOcommon::CargarDataSet():" & vbNewLine & ex.Message)
@@ -402,9 +407,7 @@ Module ModADOcommon
                     Next
 
                 Else
-                    ' A count mismatch throws nothing. The user sees a message box and the caller
-                    ' gets an empty DataSet.
-                    MessageBox.Show("El numero de consultas SQL no corresponde con las Tablas consultadas.")
+                    Throw New Exception("El numero de consultas SQL no corresponde con las Tablas consultadas.")
                 End If
 
             Else
@@ -555,10 +558,7 @@ Module ModADOcommon
                     ' No queremos que lancen la input box en el código
                     ' si se produce un error. Mejor decidirlo por código.
                     AñadirLogQuery("SUCCESS#ModADOcommon::BDDExecuteNonQuery(miSQL='" & miSQL & "')")
-                    ' In the OleDB branch an error is shown in a message box and the function
-                    ' returns Nothing. Callers cannot tell an error from an empty result there;
-                    ' the other branches throw.
-                    MessageBox.Show("ModADO::BDDExecuteReader(): " & vbNewLine & ex.Message)
+                    Throw New Exception("ModADO::BDDExecuteReader(): " & vbNewLine & ex.Message)
                 Finally
                     myCommand.Dispose()
                     myConnection.Close()
@@ -671,19 +671,21 @@ Module ModADOcommon
             Using SqlCommand As New System.Data.SqlClient.SqlCommand("sp_makewebtask", myConnection)
 
                 SqlCommand.CommandType = System.Data.CommandType.StoredProcedure
-                SqlCommand.Parameters.Add("@outputfile", SqlDbType.NVarChar).Value = Comillas(ARGoutputFile)
-                SqlCommand.Parameters.Add("@query", SqlDbType.Text).Value = Comillas(ARGquery)
+                SqlCommand.Parameters.Add("@outputfile", SqlDbType.NVarChar).Value = ARGoutputFile
+                SqlCommand.Parameters.Add("@query", SqlDbType.Text).Value = ARGquery
                 ' TinyInt parameters accept only 0 to 255; other values fail when the command
                 ' executes.
                 SqlCommand.Parameters.Add("@colheaders", SqlDbType.TinyInt).Value = ARGcolheaders
                 SqlCommand.Parameters.Add("@fixedfont", SqlDbType.TinyInt).Value = ARGFixedFont
                 SqlCommand.Parameters.Add("@lastupdated", SqlDbType.TinyInt).Value = ARGlastupdated
-                SqlCommand.Parameters.Add("@resultstitle", SqlDbType.NVarChar).Value = Comillas(ARGresultstitle)
+                SqlCommand.Parameters.Add("@resultstitle", SqlDbType.NVarChar).Value = ARGresultstitle
                 SqlCommand.ExecuteNonQuery()
             End Using
 
         Catch ex As Exception
             Throw New Exception("ModADO::SQLEjecutar_SP_MakeWebTask(): " & vbNewLine & ex.Message)
+        Finally
+            myConnection.Close()
         End Try
 
     End Sub
@@ -716,6 +718,8 @@ Module ModADOcommon
 
         Catch ex As Exception
             Throw New Exception("ModADO::SQLGenerarExcel(): " & vbNewLine & ex.Message)
+        Finally
+            myConnection.Close()
         End Try
 
     End Sub
@@ -778,10 +782,10 @@ Module ModADOcommon
                     If itemKey.StartsWith("MSSQL.") Then miCounter += 1
                 Next
 
-                ReDim strMSSQL(miCounter)
-                ReDim strInstanceArray(miCounter)
-                ReDim strVersionArray(miCounter)
-                ReDim strEditionArray(miCounter)
+                ReDim strMSSQL(miCounter - 1)
+                ReDim strInstanceArray(miCounter - 1)
+                ReDim strVersionArray(miCounter - 1)
+                ReDim strEditionArray(miCounter - 1)
 
                 Dim i As Integer = 0
                 For Each itemKey As String In subNames
@@ -1042,25 +1046,25 @@ Module ModADOcommon
             Dim FechaFormateada As String = ""
 
             ' Creamos la cadena de fecha formateada
-            If Patron(0) = "dd" Then
+            If Patron(0).StartsWith("d") Then
                 FechaFormateada += FechaMiniformateada(0) & myDate.DateSeparator
-            ElseIf Patron(0) = "MM" Then
+            ElseIf Patron(0).StartsWith("M") Then
                 FechaFormateada += FechaMiniformateada(1) & myDate.DateSeparator
             Else
                 FechaFormateada += FechaMiniformateada(2) & myDate.DateSeparator
             End If
             '
-            If Patron(1) = "dd" Then
+            If Patron(1).StartsWith("d") Then
                 FechaFormateada += FechaMiniformateada(0) & myDate.DateSeparator
-            ElseIf Patron(1) = "MM" Then
+            ElseIf Patron(1).StartsWith("M") Then
                 FechaFormateada += FechaMiniformateada(1) & myDate.DateSeparator
             Else
                 FechaFormateada += FechaMiniformateada(2) & myDate.DateSeparator
             End If
             '
-            If Patron(2) = "dd" Then
+            If Patron(2).StartsWith("d") Then
                 FechaFormateada += FechaMiniformateada(0)
-            ElseIf Patron(2) = "MM" Then
+            ElseIf Patron(2).StartsWith("M") Then
                 FechaFormateada += FechaMiniformateada(1)
             Else
                 FechaFormateada += FechaMiniformateada(2)
@@ -1121,9 +1125,9 @@ Module ModADOcommon
         Select Case BDD.TipoAcesso
             Case eTipoBDD.OleDB
                 ' The Access literal keeps only the date, drops the time and does not pad the day:
-                ' #03/5/2024#. The "/" in the format string is replaced by the current culture's
-                ' date separator.
-                strFechaFormateada = "#" & Format(myDateConvertida, "MM/d/yyyy") & "#"
+                ' #03/5/2024#. The "/" is escaped so that it stays "/" whatever the culture's date
+                ' separator.
+                strFechaFormateada = "#" & Format(myDateConvertida, "MM\/d\/yyyy") & "#"
             Case eTipoBDD.SQLClient
                 ' The unseparated yyyymmdd form, as in '20240305 14:07:09.000', is read by SQL
                 ' Server the same way under any language or DATEFORMAT setting.

@@ -45,8 +45,9 @@ Public Class frmCatalogoEmpresas
         End If
 
         ' This opens the current row straight away when the grid has rows; if the connection
-        ' failed or tb_empresas is empty, RowCount is 0 and this form stays open.
-        btnAbrir.PerformClick()
+        ' failed or tb_empresas is empty, RowCount is 0 and this form stays open. The handler is
+        ' called directly: PerformClick does nothing while the form is not yet visible.
+        btnAbrir_Click(btnAbrir, EventArgs.Empty)
 
 
     End Sub

@@ -57,7 +57,7 @@ Public Class frmConfigEmpresa
                         If DataSet.Tables(0).Rows(i).Item("clave_ciec") Is DBNull.Value Then
                             txtClaveCIEC.Text = ""
                         Else
-                            txtClaveCIEC.Text = DataSet.Tables(0).Rows(i).Item("clave_ciec")
+                            txtClaveCIEC.Text = DescifrarSecreto(DataSet.Tables(0).Rows(i).Item("clave_ciec"))
                         End If
                     Next
                 End If
@@ -108,7 +108,7 @@ Public Class frmConfigEmpresa
 
         Try
             If ValidarCSD(DirCSD, DirKEY, txtPassKey.Text) Then
-                Dim nameFilepfx As String = Replace(DirCSD, ".cer", ".pfx")
+                Dim nameFilepfx As String = DirPFX
                 pfxB64 = FileToBase64(nameFilepfx)
             Else
                 Exit Sub
@@ -127,12 +127,14 @@ Public Class frmConfigEmpresa
                 Sql = "INSERT INTO tb_empresas "
                 Sql = Sql & "(id_empresa,rfc,razon_social,clave_ciec,pfx,passphrase)"
                 Sql = Sql & " VALUES "
-                Sql = Sql & "(" & nuevoID("SELECT id_empresa FROM tb_empresas ORDER BY id_empresa", "tb_empresas") & ", "
+                ' The new id becomes the current one, so that a later Guardar updates this row.
+                codEmpresa = nuevoID("SELECT id_empresa FROM tb_empresas ORDER BY id_empresa", "tb_empresas")
+                Sql = Sql & "(" & codEmpresa & ", "
                 Sql = Sql & Comillas(txtRFC.Text.Trim) & ", "
                 Sql = Sql & Comillas(txtRazonSocial.Text.Trim) & ", "
-                Sql = Sql & Comillas(txtClaveCIEC.Text.Trim) & ", "
+                Sql = Sql & Comillas(CifrarSecreto(txtClaveCIEC.Text.Trim)) & ", "
                 Sql = Sql & Comillas(pfxB64.ToString) & ", "
-                Sql = Sql & Comillas(txtPassKey.Text) & " "
+                Sql = Sql & Comillas(CifrarSecreto(txtPassKey.Text)) & " "
                 Sql = Sql & ")"
 
                 BDDExecuteNonQuery(Sql, MiBaseDeDatos)
@@ -150,9 +152,9 @@ Public Class frmConfigEmpresa
                 Sql = "UPDATE tb_empresas "
                 Sql = Sql & "SET rfc=" & Comillas(txtRFC.Text) & ", "
                 Sql = Sql & "razon_social=" & Comillas(txtRazonSocial.Text) & ", "
-                Sql = Sql & "clave_ciec=" & Comillas(txtClaveCIEC.Text.Trim) & ", "
+                Sql = Sql & "clave_ciec=" & Comillas(CifrarSecreto(txtClaveCIEC.Text.Trim)) & ", "
                 Sql = Sql & "pfx=" & Comillas(pfxB64.ToString) & ", "
-                Sql = Sql & "passphrase=" & Comillas(txtPassKey.Text.Trim) & " "
+                Sql = Sql & "passphrase=" & Comillas(CifrarSecreto(txtPassKey.Text.Trim)) & " "
                 Sql = Sql & "WHERE id_empresa=" & codEmpresa
                 BDDExecuteNonQuery(Sql, MiBaseDeDatos)
 

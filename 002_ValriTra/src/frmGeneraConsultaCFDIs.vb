@@ -16,9 +16,10 @@ Public Class frmGeneraConsultaCFDIs
         dtpFinal.Value = FechaFin_Consulta
 
         ' In automatic mode the requests run during Load, before the window is shown, and the
-        ' click handler then closes the form.
+        ' click handler then closes the form. The handler is called directly, since PerformClick
+        ' does nothing while the form is not yet visible.
         If Tipo_Descarga = "AUTOMATICO" Then
-            btnGenerarSolicitud.PerformClick()
+            btnGenerarSolicitud_Click(btnGenerarSolicitud, EventArgs.Empty)
         End If
     End Sub
 

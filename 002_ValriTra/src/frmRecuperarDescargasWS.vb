@@ -9,15 +9,16 @@ Public Class frmRecuperarDescargasWS
             cargarDGVSolicitudes()
         End If
         ' AUTOMATICO shows the request dialog, verifies every request once it closes, then ends
-        ' the whole process.
+        ' the whole process. The handlers are called directly: PerformClick does nothing while the
+        ' form is not yet visible.
         If Zenvovia_STD.Tipo_Descarga = "AUTOMATICO" Then
-            btnGuardar.PerformClick()
-            ButtonVerificarTodo.PerformClick()
+            btnGuardar_Click(btnGuardar, EventArgs.Empty)
+            ButtonVerificarTodo_Click(ButtonVerificarTodo, EventArgs.Empty)
             End
         End If
         ' AUTODESCARGA only verifies and downloads, then ends the process.
         If Zenvovia_STD.Tipo_Descarga = "AUTODESCARGA" Then
-            ButtonVerificarTodo.PerformClick()
+            ButtonVerificarTodo_Click(ButtonVerificarTodo, EventArgs.Empty)
             End
         End If
 
@@ -167,7 +168,8 @@ Public Class frmRecuperarDescargasWS
             If result.Split(",")(1) = "" And result.Split(",")(2) = "No se encontró la información" Then
                 btnEliminar.PerformClick()
             End If
-            If fecha_solicitud <= LastDayOD_CurrentMonth Then
+            ' Only while the request is still pending: a delete above clears UltimoPaqueteVerificado.
+            If fecha_solicitud <= LastDayOD_CurrentMonth And Zenvovia_STD.UltimoPaqueteVerificado = id_solicitud Then
                 If Zenvovia_STD.Tipo_Descarga = "MANUAL" Then
                     If MessageBox.Show("La Solicitud no ha sido atendida en más de 7 días y es probable que ya no tenga respuesta por parte del SAT. ¿Desea eliminar la solicitud sin respuesta ahora? " & id_solicitud.ToString, Application.ProductName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.OK Then
                         btnEliminar.PerformClick()
@@ -367,7 +369,7 @@ Public Class frmRecuperarDescargasWS
         ' deletes.
         If ErrorDescarga = 0 And Zenvovia_STD.UltimoPaqueteDescargado <> "" Then
             If Zenvovia_STD.Tipo_Descarga = "MANUAL" Then
-                If MessageBox.Show("La solicitud se descargo Exitosamente. ¿Desea Eliminarla ahora? " & idPaquete, Application.ProductName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.OK Then
+                If MessageBox.Show("La solicitud se descargo Exitosamente. ¿Desea Eliminarla ahora? " & Zenvovia_STD.UltimoPaqueteVerificado, Application.ProductName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.OK Then
                     btnEliminar.PerformClick()
                 End If
             Else
@@ -377,7 +379,7 @@ Public Class frmRecuperarDescargasWS
             ' Only the last failure message is checked, because each failure overwrites it.
             If Zenvovia_STD.EstadoDescarga = "Maximo de descargas permitidas." Then
                 If Zenvovia_STD.Tipo_Descarga = "MANUAL" Then
-                    If MessageBox.Show("La solicitud no acepta más descargas. ¿Desea Eliminarla ahora? " & idPaquete, Application.ProductName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.OK Then
+                    If MessageBox.Show("La solicitud no acepta más descargas. ¿Desea Eliminarla ahora? " & Zenvovia_STD.UltimoPaqueteVerificado, Application.ProductName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.OK Then
                         btnEliminar.PerformClick()
                     End If
                 Else

@@ -172,7 +172,7 @@ Module modFunciones
                         Else
                             ' Must be assigned before ObtenerX509Certificado below, which reads
                             ' passPFX.
-                            passPFX = CStr(DataSet.Tables(0).Rows(I).Item("passphrase"))
+                            passPFX = DescifrarSecreto(CStr(DataSet.Tables(0).Rows(I).Item("passphrase")))
                         End If
 
                         If DataSet.Tables(0).Rows(I).Item("pfx") Is System.DBNull.Value Then

@@ -20,11 +20,11 @@ Module modUtil
 
     Sub LimpiarCajas(ByRef Contenedor As System.Windows.Forms.Control.ControlCollection)
         For Each ctrl As Control In Contenedor
-            ' Containers match only by exact type, so classes derived from them are not searched.
-            ' TypeOf below also clears classes derived from TextBox.
+            ' Containers match by exact type, but any Panel (such as a SplitContainer's SplitterPanel)
+            ' is searched. TypeOf below also clears classes derived from TextBox.
             If ctrl.GetType Is GetType(GroupBox) Then
                 LimpiarCajas(CType(ctrl, GroupBox).Controls)
-            ElseIf ctrl.GetType Is GetType(Panel) Then
+            ElseIf TypeOf ctrl Is Panel Then
                 LimpiarCajas(CType(ctrl, Panel).Controls)
             ElseIf ctrl.GetType Is GetType(FlowLayoutPanel) Then
                 LimpiarCajas(CType(ctrl, FlowLayoutPanel).Controls)
@@ -57,7 +57,19 @@ Module modUtil
         End Try
     End Function
 
-    Public Function Base64ToByte(stringBase64 As String) As Byte
+    ''' <summary>
+    ''' Cifra un secreto (contraseña) para guardarlo en la base de datos, con la protección de datos
+    ''' de la cuenta del usuario; DescifrarSecreto devuelve el texto original.
+    ''' </summary>
+    Public Function CifrarSecreto(Texto As String) As String
+        Return Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(Encoding.UTF8.GetBytes(Texto), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+    End Function
+
+    Public Function DescifrarSecreto(Texto As String) As String
+        Return Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(Texto), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+    End Function
+
+    Public Function Base64ToByte(stringBase64 As String) As Integer
         Dim Binario As Byte()
         Try
             Binario = System.Convert.FromBase64String(stringBase64)
@@ -173,7 +185,7 @@ Module modUtil
                         End If
                         '4.- Convertimos a tipo pem la llave 
                         LlavePEM = EjecutaOpenSSl("pkcs8 -inform DER -in " & CitaArgumento(DirKEY) & " -passin " & CitaArgumento("pass:" & passphrase))
-                        If LlavePEM = Nothing Then
+                        If LlavePEM = Nothing OrElse LlavePEM.Contains("ERROR en comando OpenSSL") Then
                             MessageBox.Show("La contraseña es incorrecta, ingresela de nuevo.")
                             If Directory.Exists(Dirtemp) Then
                                 Directory.Delete(Dirtemp, True)
@@ -248,18 +260,17 @@ Module modUtil
                             Return False
                         End If
 
-                        ' Replace is case-sensitive and replaces every ".cer" in the whole path,
-                        ' directories included.
-                        DirPFX = Replace(cer, ".cer", ".pfx")
+                        ' Only the file's extension changes, whatever its case.
+                        DirPFX = Path.ChangeExtension(cer, ".pfx")
                         Dim wShell As Object = CreateObject("WScript.Shell")
 
                         'en el comando de pfx se debe poner de la siguente forma:
                         'openssl pkcs12 -export -out archPFXPEM & "\" & archCerPEM & ".pfx" -inkey archPEMKey & "\" & archKeyPEM & ".pem" -in archPEMCer & "\" & archCerPEM & ".pem"
                         Dim wExeComando As String = (CitaArgumento(Application.StartupPath & "\OPENSSL\openssl") & " pkcs12 -export -out " & CitaArgumento(DirPFX) & " -inkey " & CitaArgumento(Dirtemp & "\" & NombreKEY & ".pem") & " -in " & CitaArgumento(Dirtemp & "\" & NombreCSD & ".pem") & " -passout " & CitaArgumento("pass:" & passphrase))
-                        ' WScript.Shell.Run with no third argument does not wait for openssl to
-                        ' finish. The fixed sleep that follows is the only wait before the file
-                        ' check.
-                        wShell.Run(wExeComando, 1)
+                        ' A PFX left by an earlier run is removed, and WScript.Shell.Run waits for
+                        ' openssl to finish before the file check.
+                        If System.IO.File.Exists(DirPFX) Then System.IO.File.Delete(DirPFX)
+                        wShell.Run(wExeComando, 1, True)
                         Thread.Sleep(5000)
                         If System.IO.File.Exists(DirPFX) = True Then
                             ExistePFX = True
@@ -282,6 +293,9 @@ Module modUtil
         Catch ex As Exception
             MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return False
+        Finally
+            ' The decrypted key's PEM never stays on disk, whatever the outcome.
+            If Directory.Exists(Dirtemp) Then Directory.Delete(Dirtemp, True)
         End Try
 
     End Function
@@ -342,6 +356,7 @@ Module modUtil
         ' then returns an error banner followed by the stderr text, and never returns an empty
         ' string.
         If stdOutput <> Nothing Then 'si la salida esta vacia se mostrara el resultado encontro errores
+            wproceso.Dispose()
             Return stdOutput
         Else
             'SE recuperan los errores
@@ -353,6 +368,7 @@ Module modUtil
             wresult = wresult & vbNewLine & "ERROR en comando OpenSSL: "
             wresult = wresult & vbNewLine & "============================================="
             wresult = wresult & vbNewLine & wretorno
+            wproceso.Dispose()
 
             Return wresult
         End If

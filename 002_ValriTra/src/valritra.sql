@@ -3,10 +3,12 @@ CREATE TABLE IF NOT EXISTS tb_empresas (
   id_empresa INT NOT NULL PRIMARY KEY,
   rfc VARCHAR(13),
   razon_social VARCHAR(255),
-  clave_ciec VARCHAR(50),
+  clave_ciec TEXT,
   pfx MEDIUMTEXT,
-  passphrase VARCHAR(255)
+  passphrase TEXT
 );
+-- clave_ciec and passphrase hold the program's encrypted text (a database made before needs this).
+ALTER TABLE tb_empresas MODIFY clave_ciec TEXT, MODIFY passphrase TEXT;
 
 CREATE TABLE IF NOT EXISTS tb_solicitudes (
   id_solicitud VARCHAR(50) NOT NULL PRIMARY KEY,

@@ -35,6 +35,22 @@ Public Class ModADOcommonTests
         Dim fecha As String = FormatoFecha(CStr(New Date(2026, 3, 5, 14, 7, 9)), MiBaseDeDatos)
         Assert.Equal("'2026-03-05 14:07:09.000'", fecha)
         Assert.Equal("2026-03-05 14:07:09|O'Brien|1", BDDExecuteReader("SELECT CONCAT(CAST(" & fecha & " AS DATETIME), '|', " & Comillas("O'Brien") & ", '|', " & FormatoBoolean(True, MiBaseDeDatos) & ")", MiBaseDeDatos))
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture, culturaUI = Threading.Thread.CurrentThread.CurrentUICulture
+        Dim access As sBDDStruct = MiBaseDeDatos
+        access.TipoAcesso = eTipoBDD.OleDB
+        Try
+            ' A day-first date under a culture whose pattern has single letters ("M/d/yyyy").
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            Threading.Thread.CurrentThread.CurrentUICulture = Threading.Thread.CurrentThread.CurrentCulture
+            Assert.Equal("'2026-01-03 00:00:00.000'", FormatoFecha("03/01/2026", MiBaseDeDatos, True))
+            ' Access keeps "/" under a culture that separates with dots.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Threading.Thread.CurrentThread.CurrentUICulture = Threading.Thread.CurrentThread.CurrentCulture
+            Assert.Equal("#03/5/2026#", FormatoFecha("05.03.2026", access))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Threading.Thread.CurrentThread.CurrentUICulture = culturaUI
+        End Try
     End Sub
 
     ' Leaves the database empty for the next test and for the program.

@@ -28,7 +28,7 @@ Public Module Programa
     ''' <summary>Company 1, AAA010101AAA with the PFX of tests/data/fiel, stored as Guardar stores it.</summary>
     Public Sub EmpresaDePrueba()
         Sql("INSERT INTO tb_empresas (id_empresa, rfc, razon_social, pfx, passphrase) VALUES (@p0, @p1, @p2, @p3, @p4)",
-            1, "AAA010101AAA", "Empresa de prueba", Convert.ToBase64String(DatosPrueba.Pfx("fiel")), "12345678a")
+            1, "AAA010101AAA", "Empresa de prueba", Convert.ToBase64String(DatosPrueba.Pfx("fiel")), CifrarSecreto("12345678a"))
     End Sub
 
     ''' <summary>The start parameters (paths and dates of a run in MANUAL mode), company 1 opened as Abrir does.</summary>

@@ -60,4 +60,19 @@ Public Class ServiciosSatTests
         Dim sinCfdis As String() = VerificarSolicitud(cert, modVariables.Autorization, Solicitar("AAA010101AAA", "2026-03-20")).Split(","c)
         Assert.Equal({"5", "Rechazada"}, sinCfdis.Take(2))
     End Sub
+
+    ''' <summary>The digest signed is that of the request sent, canonicalized as the service reads it.</summary>
+    <Fact>
+    Public Sub VerificacionDigiereLaSolicitudQueEnvia()
+        Dim peticion As New Xml.XmlDocument()
+        peticion.LoadXml(New ValriTra.MibeRex.VerificaSolicitud().Generate(cert, "AAA010101AAA", "ID-1"))
+        Dim firma As Xml.XmlNode = peticion.GetElementsByTagName("Signature")(0)
+        Dim digest As String = firma("SignedInfo")("Reference")("DigestValue").InnerText
+        firma.ParentNode.RemoveChild(firma)
+        Dim cuerpo As New Xml.XmlDocument()
+        cuerpo.LoadXml(peticion.GetElementsByTagName("des:VerificaSolicitudDescarga")(0).OuterXml)
+        Dim c14n As New Security.Cryptography.Xml.XmlDsigExcC14NTransform()
+        c14n.LoadInput(cuerpo)
+        Assert.Equal(digest, Convert.ToBase64String(Security.Cryptography.SHA1.Create().ComputeHash(CType(c14n.GetOutput(GetType(Stream)), Stream))))
+    End Sub
 End Class

@@ -30,8 +30,14 @@ Public Class TrabajosTests
         Using d As New Dialogos(), f As frmConfigEmpresa = ConfigEmpresa("AAA010101AAA", "Empresa de prueba")
             f.btnGuardar.PerformClick()
             Assert.True(d.Vio("Datos guardados exitosamente."), String.Join(" | ", d.Textos))
+            ' Saving again updates the same company.
+            f.btnGuardar.PerformClick()
+            Assert.True(d.Vio("Datos actualizados exitosamente."), String.Join(" | ", d.Textos))
         End Using
+        Assert.Equal(1L, CLng(Sql("SELECT COUNT(*) FROM tb_empresas")))
         Assert.Equal("AAA010101AAA", Sql("SELECT rfc FROM tb_empresas WHERE id_empresa = @p0", 1))
+        ' The passphrase is not stored as it was typed.
+        Assert.NotEqual("12345678a", Sql("SELECT passphrase FROM tb_empresas WHERE id_empresa = @p0", 1))
         Dim pfx As Byte() = Convert.FromBase64String(CStr(Sql("SELECT pfx FROM tb_empresas WHERE id_empresa = @p0", 1)))
         Assert.True(New X509Certificate2(pfx, "12345678a").HasPrivateKey)
     End Sub
@@ -174,6 +180,22 @@ Public Class TrabajosTests
             Assert.True(d.Vio(mensaje), String.Join(" | ", d.Textos))
         End Using
         Assert.Equal(0L, Solicitudes())
+    End Sub
+
+    ' Unattended, a rejected request older than seven days is deleted once; the next one stays.
+    <Fact>
+    Public Sub VerificarEliminaUnaVezLaRechazadaAntigua()
+        EmpresaDePrueba()
+        AbrirEmpresa()
+        Using d As New Dialogos()
+            Solicitar(#1/1/2025#, #1/31/2025#, True, False, d)
+            Sql("UPDATE tb_solicitudes SET fecha_solicitud = @p0", Today.AddDays(-10))
+            Solicitar(#1/1/2026#, #3/31/2026#, True, False, d)
+            Dim f As frmRecuperarDescargasWS = Descargas()
+            Zenvovia_STD.Tipo_Descarga = "AUTODESCARGA"
+            f.btnVerificarSolicitud.PerformClick()
+        End Using
+        Assert.Equal(1L, Solicitudes())
     End Sub
 
     <Theory>

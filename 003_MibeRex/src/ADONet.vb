@@ -240,7 +240,10 @@ Public Class ADONet
             Try
                 myTransaction.Commit()
             Catch ex As Exception
-                myTransaction.Rollback()                                                            ' Tenemos errores: vuelvo atras
+                Try
+                    myTransaction.Rollback()                                                        ' Tenemos errores: vuelvo atras
+                Catch                                                                               ' ya revertida por BDDExecuteNonQueryTRANS
+                End Try
                 Throw New Exception("ModADO::FinalizarTransaction():" & vbNewLine & ex.Message)
             End Try
         Finally
@@ -312,6 +315,7 @@ Public Class ADONet
 
                         Catch ex As Exception                                                                       ' error al cargar el dataset con la consulta a la BDD
                             AñadirLogQuery("SUCCESS#ModADOcommon::BDDExecuteNonQuery(miSQL='" & Querys(cont) & "')")
+                            If miConexionDataSet IsNot Nothing Then miConexionDataSet.Close()
                             ' Tables loaded before the failing query are lost, because the
                             ' exception leaves before the DataSet is returned.
                             Throw New Exception("ModADOcommon::CargarDataSet():" & vbNewLine & ex.Message)
@@ -509,17 +513,19 @@ Public Class ADONet
             miSQLConnection.Open()
             Using Command As New SqlCommand("sp_makewebtask", miSQLConnection)
                 Command.CommandType = CommandType.StoredProcedure
-                Command.Parameters.Add("@outputfile", SqlDbType.NVarChar).Value = Comillas(ARGoutputFile)
-                Command.Parameters.Add("@query", SqlDbType.Text).Value = Comillas(ARGquery)
+                Command.Parameters.Add("@outputfile", SqlDbType.NVarChar).Value = ARGoutputFile
+                Command.Parameters.Add("@query", SqlDbType.Text).Value = ARGquery
                 ' TinyInt parameters only accept values from 0 to 255.
                 Command.Parameters.Add("@colheaders", SqlDbType.TinyInt).Value = ARGcolheaders
                 Command.Parameters.Add("@fixedfont", SqlDbType.TinyInt).Value = ARGFixedFont
                 Command.Parameters.Add("@lastupdated", SqlDbType.TinyInt).Value = ARGlastupdated
-                Command.Parameters.Add("@resultstitle", SqlDbType.NVarChar).Value = Comillas(ARGresultstitle)
+                Command.Parameters.Add("@resultstitle", SqlDbType.NVarChar).Value = ARGresultstitle
                 Command.ExecuteNonQuery()
             End Using
         Catch ex As Exception
             Throw New Exception("ModADO::SQLEjecutar_SP_MakeWebTask(): " & vbNewLine & ex.Message)
+        Finally
+            miSQLConnection.Close()
         End Try
     End Sub
 
@@ -541,6 +547,8 @@ Public Class ADONet
             End Using
         Catch ex As Exception
             Throw New Exception("ModADO::SQLGenerarExcel(): " & vbNewLine & ex.Message)
+        Finally
+            miSQLConnection.Close()
         End Try
     End Sub
 
@@ -562,13 +570,11 @@ Public Class ADONet
                 For Each item In InstanceNames
                     If item.StartsWith("MSSQL.") Then MSSQLtotal += 1
                 Next
-                ' ReDim n gives n + 1 elements, so every array ends with one unused Nothing
-                ' slot. With two "MSSQL." keys the arrays hold 3 entries and the function
-                ' returns 2, so only indices 0 and 1 are filled.
-                ReDim strMSSQL(MSSQLtotal)
-                ReDim strInstanceArray(MSSQLtotal)
-                ReDim strVersionArray(MSSQLtotal)
-                ReDim strEditionArray(MSSQLtotal)
+                ' ReDim n gives n + 1 elements, so each array is dimensioned to MSSQLtotal - 1.
+                ReDim strMSSQL(MSSQLtotal - 1)
+                ReDim strInstanceArray(MSSQLtotal - 1)
+                ReDim strVersionArray(MSSQLtotal - 1)
+                ReDim strEditionArray(MSSQLtotal - 1)
                 Dim iPosArray As Integer = 0
                 For Each InstanceName In InstanceNames
                     If InstanceName.StartsWith("MSSQL.") Then
@@ -732,9 +738,9 @@ Public Class ADONet
             Dim aa() As String = Dtf.ShortDatePattern.Split(Dtf.DateSeparator)
             Dim bb() As String = Fecha.Split("/")
             Dim nFecha As String = ""
-            If aa(0) = "dd" Then nFecha &= bb(0) & Dtf.DateSeparator Else If aa(0) = "MM" Then nFecha &= bb(1) & Dtf.DateSeparator Else nFecha &= bb(2) & Dtf.DateSeparator
-            If aa(1) = "dd" Then nFecha &= bb(0) & Dtf.DateSeparator Else If aa(1) = "MM" Then nFecha &= bb(1) & Dtf.DateSeparator Else nFecha &= bb(2) & Dtf.DateSeparator
-            If aa(2) = "dd" Then nFecha &= bb(0) Else If aa(2) = "MM" Then nFecha &= bb(1) Else nFecha &= bb(2)
+            If aa(0).StartsWith("d") Then nFecha &= bb(0) & Dtf.DateSeparator Else If aa(0).StartsWith("M") Then nFecha &= bb(1) & Dtf.DateSeparator Else nFecha &= bb(2) & Dtf.DateSeparator
+            If aa(1).StartsWith("d") Then nFecha &= bb(0) & Dtf.DateSeparator Else If aa(1).StartsWith("M") Then nFecha &= bb(1) & Dtf.DateSeparator Else nFecha &= bb(2) & Dtf.DateSeparator
+            If aa(2).StartsWith("d") Then nFecha &= bb(0) Else If aa(2).StartsWith("M") Then nFecha &= bb(1) Else nFecha &= bb(2)
             Fecha = nFecha
         End If
         ' Text shorter than 13 characters is taken to have no time part. A "dd/MM/yyyy" value,
@@ -760,7 +766,7 @@ Public Class ADONet
         Select Case BDD.TipoAcesso
             Case eTipoBDD.OleDB
                 ' Access date literals are month-first inside # and drop the time part.
-                Formato = "#" & Format(fechaClass, "MM/d/yyyy") & "#"
+                Formato = "#" & Format(fechaClass, "MM\/d\/yyyy") & "#"
 
             Case eTipoBDD.SQLClient
                 ' The unseparated yyyyMMdd form is read the same way by SQL Server whatever

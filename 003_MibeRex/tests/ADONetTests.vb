@@ -127,6 +127,10 @@ Public Class ADONetTests
             Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
             Threading.Thread.CurrentThread.CurrentUICulture = Globalization.CultureInfo.InvariantCulture
             Assert.Equal("'2026-01-03 00:00:00.000'", ado.FormatoFecha("03/01/2026", Motor(ADONet.eTipoBDD.MySQL), True))
+            ' The same with a culture whose pattern has single letters ("M/d/yyyy").
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            Threading.Thread.CurrentThread.CurrentUICulture = Threading.Thread.CurrentThread.CurrentCulture
+            Assert.Equal("'2026-01-03 00:00:00.000'", ado.FormatoFecha("03/01/2026", Motor(ADONet.eTipoBDD.MySQL), True))
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = cultura
             Threading.Thread.CurrentThread.CurrentUICulture = culturaUI

@@ -14,6 +14,8 @@ Public Class DescargarSolicitud
     ''' <param name="idPaquete">ID del paquete retornado por el Servicio SOAP Verifica</param>
     ''' <returns>Devuelve la estructura XML que se envia al Servicio SOAP para la descarga del paquete.</returns>
     Public Function Generate(ByVal certificate As X509Certificate2, ByVal rfcSolicitante As String, ByVal idPaquete As String) As String
+        ' An RFC may hold "&": it is escaped for the XML.
+        rfcSolicitante = System.Security.SecurityElement.Escape(rfcSolicitante)
 
         Dim bodyWithoutDigest As String = "<des:PeticionDescargaMasivaTercerosEntrada xmlns:des=""http://DescargaMasivaTerceros.sat.gob.mx"">" _
                                           & "<des:peticionDescarga IdPaquete=""" & idPaquete & """ RfcSolicitante=""" & rfcSolicitante & """>" _

@@ -34,6 +34,9 @@ Public Class Solicitud
         ' are read before being overwritten. A value like yyyy-MM-dd becomes yyyy-MM-ddT00:00:00
         ' and yyyy-MM-ddT23:59:59.
         FixFecha(fechaInicial, fechaFinal, fechaInicial, fechaFinal)
+        ' An RFC may hold "&": the values are escaped for the XML.
+        xrfcEmisor = System.Security.SecurityElement.Escape(xrfcEmisor)
+        rfcReceptor = System.Security.SecurityElement.Escape(rfcReceptor)
 
         Dim bodyWithoutDigest As String = "<des:SolicitaDescarga" & xTipoConsulta & ">" _
                                           & "<des:solicitud " & If(modVariables.TipoConsulta = "Emitidos", "EstadoComprobante=""Todos", "EstadoComprobante=""Vigente") & """ FechaInicial=""" & fechaInicial & """ FechaFinal=""" & fechaFinal & """ TipoSolicitud=""" & TipoSolicitud & If(modVariables.TipoConsulta = "Emitidos", """ RfcEmisor=""" & xrfcEmisor & """>", """ RfcEmisor=""" & xrfcEmisor & """ RfcReceptor=""" & rfcReceptor & """>") _

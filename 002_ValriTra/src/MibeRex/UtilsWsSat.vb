@@ -175,9 +175,6 @@ Public Class UtilsWsSat
 
         xml.LoadXml(privKey.GetXml())
 
-        Console.WriteLine("Private Key XML:")
-        Console.WriteLine(xml.GetXml())
-
         Dim modulus_b64 As String = xml.GetChildContent("Modulus")
 
         Console.WriteLine("Base64 modulus = " & modulus_b64)

@@ -22,11 +22,13 @@ Public Class VerificaSolicitud
     Public Function Generate(ByVal certificate As X509Certificate2, _
                              ByVal rfcSolicitante As String, _
                              ByVal idSolicitud As String) As String
+        ' An RFC may hold "&": it is escaped for the XML.
+        rfcSolicitante = System.Security.SecurityElement.Escape(rfcSolicitante)
 
         ' Only this string is hashed for DigestValue. The envelope copy further down is assembled
         ' separately.
         Dim bodyWithoutDigest As String = "<des:VerificaSolicitudDescarga xmlns:des=""http://DescargaMasivaTerceros.sat.gob.mx"">" _
-                                  & "<des:solicitud IdSolicitud=""" & idSolicitud & """ RfcSolicitante=""" & rfcSolicitante & ">" _
+                                  & "<des:solicitud IdSolicitud=""" & idSolicitud & """ RfcSolicitante=""" & rfcSolicitante & """>" _
                                   & "</des:solicitud>" _
                                   & "</des:VerificaSolicitudDescarga>"
 
@@ -190,6 +192,7 @@ Public Class VerificaSolicitud
                                                 ' never clears the list, so repeated calls
                                                 ' accumulate entries, including duplicates.
                                                 modVariables.IdPaquetesArrayList.Add(Result.ChildNodes.Item(i).InnerText.ToString)
+                                                IDP = If(IDP Is Nothing, "", IDP & ",") & Result.ChildNodes.Item(i).InnerText.ToString
                                                 Console.WriteLine(Result.ChildNodes.Item(i).InnerText.ToString)
                                             Next
                                         End If
