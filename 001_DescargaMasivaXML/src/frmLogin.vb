@@ -20,11 +20,12 @@ Public Class frmLogin
     End Sub
 
     ''' <summary>
-    ''' Each activation clicks Ingresar, so a form filled in by Load goes to the menu with no user
-    ''' input.
+    ''' The first activation clicks Ingresar, so a form filled in by Load goes to the menu with no user
+    ''' input. Later activations do not, so a missing clave's message shows once and the user types it.
     ''' </summary>
     Private Sub frmLogin_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
 
+        RemoveHandler Me.Activated, AddressOf frmLogin_Activated
         cmIngresar.PerformClick()
 
     End Sub

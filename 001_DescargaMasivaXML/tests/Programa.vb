@@ -31,6 +31,23 @@ Module Programa
         Loop
     End Function
 
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal nombre As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11.so.6" (ByVal display As IntPtr) As IntPtr
+    Private Declare Function XInternAtom Lib "libX11.so.6" (ByVal display As IntPtr, ByVal nombre As String, ByVal existente As Boolean) As IntPtr
+    Private Declare Function XChangeProperty Lib "libX11.so.6" (ByVal display As IntPtr, ByVal ventana As IntPtr, ByVal propiedad As IntPtr, ByVal tipo As IntPtr,
+        ByVal formato As Integer, ByVal modo As Integer, ByRef datos As IntPtr, ByVal elementos As Integer) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+
+    ''' <summary>
+    ''' What a window manager does on activating a window (there is none under Xvfb): sets the root's
+    ''' _NET_ACTIVE_WINDOW (type WINDOW, atom 33), from which Mono raises the form's Activated.
+    ''' </summary>
+    Public Sub Activar(ByVal ventana As String)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        XChangeProperty(display, XDefaultRootWindow(display), XInternAtom(display, "_NET_ACTIVE_WINDOW", False), New IntPtr(33), 32, 0, New IntPtr(CLng(ventana)), 1)
+        XCloseDisplay(display)
+    End Sub
+
     Public Function Xdotool(ByVal argumentos As String) As String
         Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim salida As String = p.StandardOutput.ReadToEnd()

@@ -18,6 +18,28 @@ Public Class ProgramaTests
         End Using
     End Sub
 
+    ''' <summary>1.1: with field 2 empty, activation shows the clave message once; the user then types it and goes on.</summary>
+    <Fact>
+    Public Sub SinClaveElMensajeSaleUnaVez()
+        Using p As Process = Iniciar(String.Format(Campos, Path.GetTempPath()).Replace("|clave|", "||"))
+            Try
+                Dim login As String = Ventana("^Iniciar Sesion$")
+                Activar(login)
+                Xdotool("mousemove --window " & Ventana("^OK$") & " 5 5 click 1")
+                ' The activation leaves the login and comes back to it, as a window manager does.
+                Activar("0")
+                Activar(login)
+                Assert.Equal("", Ventana("^OK$", 3))
+                Xdotool("mousemove --window " & login & " 100 66 click 1")
+                Xdotool("type clave")
+                Xdotool("mousemove --window " & Ventana("^Ingresar$") & " 10 10 click 1")
+                Assert.NotEqual("", Ventana("^Zenvovia_OrganizadorXML V6"))
+            Finally
+                If Not p.HasExited Then p.Kill()
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>1.1: a missing required field (the start date) shows its message and ends the program.</summary>
     <Fact>
     Public Sub FaltaUnParametroTerminaElPrograma()
