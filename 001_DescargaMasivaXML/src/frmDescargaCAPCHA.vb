@@ -52,11 +52,8 @@ Public Class frmDescargaCAPCHA
 
     Private Sub _wbSat_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs)
 
-        Dim fIni_Anio As Integer = txtFechaIni.Value.Year
-        Dim fIni_Mes As Integer = txtFechaIni.Value.Month
-        Dim fIni_Dia As Integer = txtFechaIni.Value.Day
-        Dim fFin_Mes As Integer = txtFechaFin.Value.Month
-        Dim fFin_DIA As Integer = txtFechaFin.Value.Day
+        Dim fIni_Dia As Date = txtFechaIni.Value.Date
+        Dim fFin_DIA As Date = txtFechaFin.Value.Date
         Dim hora As Integer
 
         If _wbSat.Url = New Uri("https://cfdiau.sat.gob.mx/nidp/wsfed/ep?id=SATUPCFDiCon&sid=0&option=credential&sid=0") Then
@@ -101,34 +98,34 @@ Public Class frmDescargaCAPCHA
 
                 While fIni_Dia <= fFin_DIA
 
-                    Message(String.Format("Buscando documentos EMITIDOS del dia  {0}/{1}/{2} ...", fIni_Dia.ToString("00"), fIni_Mes.ToString("00"), fIni_Anio))
-                    FiltrarEMITIDOS(fIni_Anio, fIni_Mes, fIni_Dia, fIni_Dia, "00", "23", "00", "59")
+                    Message(String.Format("Buscando documentos EMITIDOS del dia  {0}/{1}/{2} ...", fIni_Dia.Day.ToString("00"), fIni_Dia.Month.ToString("00"), fIni_Dia.Year))
+                    FiltrarEMITIDOS(fIni_Dia.Year, fIni_Dia.Month, fIni_Dia.Day, fIni_Dia.Day, "00", "23", "00", "59")
                     If DescargaLimite >= 500 Then
                         While fIni_Dia <= fFin_DIA
                             For hora = 0 To 23
-                                Message(String.Format("Buscando documentos EMITIDOS del dia {0}/{1}/{2}  {3}:{4}:{5} ===> {6}:{7}:{8} ...", fIni_Dia.ToString("00"), fIni_Mes, fIni_Anio, hora.ToString("00"), "00", "00", hora.ToString("00"), "59", "59"))
-                                FiltrarEMITIDOS(fIni_Anio, fIni_Mes, fIni_Dia, fIni_Dia, hora, hora, "00", "59")
+                                Message(String.Format("Buscando documentos EMITIDOS del dia {0}/{1}/{2}  {3}:{4}:{5} ===> {6}:{7}:{8} ...", fIni_Dia.Day.ToString("00"), fIni_Dia.Month, fIni_Dia.Year, hora.ToString("00"), "00", "00", hora.ToString("00"), "59", "59"))
+                                FiltrarEMITIDOS(fIni_Dia.Year, fIni_Dia.Month, fIni_Dia.Day, fIni_Dia.Day, hora, hora, "00", "59")
                                 If DescargaLimite >= 500 Then
                                     While fIni_Dia <= fFin_DIA
-                                        hora = 1
+                                        hora = 0
                                         While hora <= 23
                                             For b As Integer = 0 To 59
-                                                Message(String.Format("Buscando documentos EMITIDOS del dia {0}/{1}/{2}  {3}:{4}:{5} ===> {6}:{7}:{8} ...", fIni_Dia.ToString("00"), fIni_Mes, fIni_Anio, hora.ToString("00"), b.ToString("00"), "00", hora.ToString("00"), b.ToString("00"), "59"))
-                                                FiltrarEMITIDOS(fIni_Anio, fIni_Mes, fIni_Dia, fIni_Dia, hora, hora, b, b)
+                                                Message(String.Format("Buscando documentos EMITIDOS del dia {0}/{1}/{2}  {3}:{4}:{5} ===> {6}:{7}:{8} ...", fIni_Dia.Day.ToString("00"), fIni_Dia.Month, fIni_Dia.Year, hora.ToString("00"), b.ToString("00"), "00", hora.ToString("00"), b.ToString("00"), "59"))
+                                                FiltrarEMITIDOS(fIni_Dia.Year, fIni_Dia.Month, fIni_Dia.Day, fIni_Dia.Day, hora, hora, b, b)
                                                 If DescargaLimite < 500 Then
                                                     ProcessResult()
                                                 End If
                                             Next
                                             hora += 1
                                         End While
-                                        fIni_Dia += 1
+                                        fIni_Dia = fIni_Dia.AddDays(1)
                                     End While
                                 End If
                             Next
-                            fIni_Dia += 1
+                            fIni_Dia = fIni_Dia.AddDays(1)
                         End While
                     End If
-                    fIni_Dia += 1
+                    fIni_Dia = fIni_Dia.AddDays(1)
                 End While
 
                 Me.Cursor = Cursors.Default
@@ -150,31 +147,31 @@ Public Class frmDescargaCAPCHA
                 Me.Cursor = Cursors.WaitCursor
 
                 While fIni_Dia <= fFin_DIA
-                    Message(String.Format("Buscando documentos RECIBIDOS del dia  {0}/{1}/{2} ...", fIni_Dia.ToString("00"), fIni_Mes.ToString("00"), fIni_Anio))
-                    FiltrarRECIBIDOS(fIni_Anio, fIni_Mes, fIni_Dia, "00", "23", "00", "59")
+                    Message(String.Format("Buscando documentos RECIBIDOS del dia  {0}/{1}/{2} ...", fIni_Dia.Day.ToString("00"), fIni_Dia.Month.ToString("00"), fIni_Dia.Year))
+                    FiltrarRECIBIDOS(fIni_Dia.Year, fIni_Dia.Month, fIni_Dia.Day, "00", "23", "00", "59")
                     If DescargaLimite >= 500 Then
                         While fIni_Dia <= fFin_DIA
                             For hora = 0 To 23
-                                Message(String.Format("Buscando documentos RECIBIDOS del dia {0}/{1}/{2}  {3}:{4}:{5} ===> {6}:{7}:{8} ...", fIni_Dia.ToString("00"), fIni_Mes, fIni_Anio, hora.ToString("00"), "00", "00", hora.ToString("00"), "59", "59"))
-                                FiltrarRECIBIDOS(fIni_Anio, fIni_Mes, fIni_Dia, hora, hora, "00", "59")
+                                Message(String.Format("Buscando documentos RECIBIDOS del dia {0}/{1}/{2}  {3}:{4}:{5} ===> {6}:{7}:{8} ...", fIni_Dia.Day.ToString("00"), fIni_Dia.Month, fIni_Dia.Year, hora.ToString("00"), "00", "00", hora.ToString("00"), "59", "59"))
+                                FiltrarRECIBIDOS(fIni_Dia.Year, fIni_Dia.Month, fIni_Dia.Day, hora, hora, "00", "59")
                                 If DescargaLimite >= 500 Then
                                     While fIni_Dia <= fFin_DIA
                                         hora = 0
                                         While hora <= 23
                                             For b As Integer = 0 To 59
-                                                Message(String.Format("Buscando documentos RECIBIDOS del dia {0}/{1}/{2}  {3}:{4}:{5} ===> {6}:{7}:{8} ...", fIni_Dia.ToString("00"), fIni_Mes, fIni_Anio, hora.ToString("00"), b.ToString("00"), "00", hora.ToString("00"), b.ToString("00"), "59"))
-                                                FiltrarRECIBIDOS(fIni_Anio, fIni_Mes, fIni_Dia, hora, hora, b, b)
+                                                Message(String.Format("Buscando documentos RECIBIDOS del dia {0}/{1}/{2}  {3}:{4}:{5} ===> {6}:{7}:{8} ...", fIni_Dia.Day.ToString("00"), fIni_Dia.Month, fIni_Dia.Year, hora.ToString("00"), b.ToString("00"), "00", hora.ToString("00"), b.ToString("00"), "59"))
+                                                FiltrarRECIBIDOS(fIni_Dia.Year, fIni_Dia.Month, fIni_Dia.Day, hora, hora, b, b)
                                             Next
                                             hora += 1
                                         End While
-                                        fIni_Dia += 1
+                                        fIni_Dia = fIni_Dia.AddDays(1)
                                     End While
                                 End If
                             Next
-                            fIni_Dia += 1
+                            fIni_Dia = fIni_Dia.AddDays(1)
                         End While
                     End If
-                    fIni_Dia += 1
+                    fIni_Dia = fIni_Dia.AddDays(1)
                 End While
                 Me.Cursor = Cursors.Default
 
@@ -701,7 +698,6 @@ Public Class frmDescargaCAPCHA
                             XMLencontrados += 1
                         End If
                     Next
-                    XMLencontrados = XMLencontrados / 2
 
                     ProgressBar1.Minimum = 0
                     ProgressBar1.Value = 0
