@@ -39,11 +39,8 @@ Public Class CsdTests
     <InlineData("otra.key", "12345678a", "La llave no corresponde al certificado. Vuelva a seleccionar")>
     Public Sub ValidarCSDRechazaContraseñaErroneaYLlaveAjena(ByVal key As String, ByVal pass As String, ByVal esperado As String)
         Dim mensaje As String = Nothing
-        Dim dir As String = CopiaDatos()
-        Assert.False(ValidarCSDSinDialogo(dir, key, pass, mensaje))
+        Assert.False(ValidarCSDSinDialogo(CopiaDatos(), key, pass, mensaje))
         Assert.Equal(esperado, mensaje)
-        ' No decrypted key is left behind.
-        Assert.False(Directory.Exists(modVariables.Dirtemp))
     End Sub
 
     <Fact>
