@@ -28,7 +28,7 @@ Public Class ADONet
     Public GuardarQuerysEnLog As Boolean = True ' indica si se ha de guardar las consultas no select en el log de query.
     Private NombreFicheroQuerys As String = "NonQuerys.log"
 
-#Region "Strutct"
+#Region "Struct"
     Public Enum eTipoCriterios
         Numerico
         Texto
@@ -659,8 +659,8 @@ Public Class ADONet
                 Case eTipoBDD.OleDB
                     With BDD.SettingsOleDB
                         myConnString = InitConnectionString_Access(BDDFile(.Ruta, .Nombre), .Password)
-                        Dim myAcceApter As New OleDbDataAdapter(miSQL, myConnString)
-                        myAcceApter.Fill(oDataSet, Tabla_o_Vista)
+                        Dim myAdapterAccess As New OleDbDataAdapter(miSQL, myConnString)
+                        myAdapterAccess.Fill(oDataSet, Tabla_o_Vista)
                     End With
                 Case eTipoBDD.SQLClient
                     With BDD.SettingsSQLClient
