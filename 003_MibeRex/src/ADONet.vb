@@ -97,8 +97,7 @@ Public Class ADONet
 
 #Region "BDD General"
     Private Function InitConnectionString_Access(ByVal BddFile As String, Optional ByVal Password As String = "") As String
-        Dim dbConnectionString As String = "Provider = Microsoft.Jet.OLEDB.4.0; Data source = " & BddFile & ";Persist Security Info=False;JET OLEDB:DATABASE PASSWORD=" & Password
-        Return dbConnectionString
+        Return "Provider = Microsoft.Jet.OLEDB.4.0; Data source = " & BddFile & ";Persist Security Info=False;JET OLEDB:DATABASE PASSWORD=" & Password
     End Function
 
     ''' <summary>
@@ -108,22 +107,18 @@ Public Class ADONet
     Private Function InitConnectionString_SQL(ByVal ServerName As String, ByVal Catalog As String, ByVal Autentificacion As sSQLServerAutenticacion, Optional ByVal IDsesion As String = "", Optional ByVal Password As String = "") As String
         Select Case Autentificacion
             Case sSQLServerAutenticacion.Windows
-                Dim dbConnectionString As String = "Data Source=" & ServerName & ";Initial Catalog=" & Catalog & ";Integrated Security=True;Pooling=False;"
-                Return dbConnectionString
+                Return "Data Source=" & ServerName & ";Initial Catalog=" & Catalog & ";Integrated Security=True;Pooling=False;"
 
             Case Else
-                Dim dbConnectionString As String = "Data Source=" & ServerName & ";Initial Catalog=" & Catalog & ";Integrated Security=False;Pooling=False;User ID=" & IDsesion & ";Password=" & Password & ";"
-                Return dbConnectionString
+                Return "Data Source=" & ServerName & ";Initial Catalog=" & Catalog & ";Integrated Security=False;Pooling=False;User ID=" & IDsesion & ";Password=" & Password & ";"
         End Select
     End Function
 
     Private Function InitConnectionString_MySQL(ByVal ServerName As String, ByVal Schema As String, Optional ByVal IDsesion As String = "", Optional ByVal Password As String = "", Optional ByVal Port As Integer = 3306) As String
-        ' Port is an Integer, so IsNothing(Port) is always False and "Port = Nothing" means
-        ' Port = 0. A structure whose Puerto was never set carries 0, not the optional
-        ' default, so this line is what turns it into 3306.
-        If IsNothing(Port) Or Port = Nothing Then Port = 3306
-        Dim dbConnectionString As String = "Server=" & ServerName & ";Port=" & Port & ";Database=" & Schema & ";Uid=" & IDsesion & ";Pwd=" & Password & ";"
-        Return dbConnectionString
+        ' A structure whose Puerto was never set carries 0, not the optional default, so this
+        ' line is what turns it into 3306.
+        If Port = 0 Then Port = 3306
+        Return "Server=" & ServerName & ";Port=" & Port & ";Database=" & Schema & ";Uid=" & IDsesion & ";Pwd=" & Password & ";"
     End Function
 #End Region
 
@@ -675,8 +670,7 @@ Public Class ADONet
                         myAdapterMySql.Fill(oDataSet, Tabla_o_Vista)
                     End With
             End Select
-            Dim ttable As DataTable = oDataSet.Tables(Tabla_o_Vista)
-            Return ttable
+            Return oDataSet.Tables(Tabla_o_Vista)
         Catch ex As Exception
             Throw New Exception("ModADO::GetDataTableXML():" & vbNewLine & ex.Message)
         End Try
