@@ -258,9 +258,9 @@ Public Class frmDescargaCAPCHA
                     btnFechaEmisionInicial.SetAttribute("value", Fecha.ToString("dd/MM/yyyy"))
 
                 End If
-                Dim btnFechaEmisionulta = _wbSat.Document.GetElementById("ctl00_MainContent_CldFechaInicial2_BtnFecha2")
-                If btnFechaEmisionulta IsNot Nothing Then
-                    btnFechaEmisionulta.InvokeMember("click")
+                Dim btnFechaEmisionInicialConsulta = _wbSat.Document.GetElementById("ctl00_MainContent_CldFechaInicial2_BtnFecha2")
+                If btnFechaEmisionInicialConsulta IsNot Nothing Then
+                    btnFechaEmisionInicialConsulta.InvokeMember("click")
                 End If
 
                 'espera a que se habilite el calendario ======================= 
@@ -277,9 +277,9 @@ Public Class frmDescargaCAPCHA
                 End While
 
                 'SELECCIONAR dia en calendario =======================
-                Dim linkDia14 As IEnumerable(Of HtmlElement) = ElementsByClass(_wbSat.Document, "dpDayHighlightTD")
-                If linkDia14 IsNot Nothing Then
-                    linkDia14.First.InvokeMember("click")
+                Dim linkDia As IEnumerable(Of HtmlElement) = ElementsByClass(_wbSat.Document, "dpDayHighlightTD")
+                If linkDia IsNot Nothing Then
+                    linkDia.First.InvokeMember("click")
                 End If
 
                 'espera a que se deshabilite el calendario ======================= 
@@ -364,9 +364,9 @@ Public Class frmDescargaCAPCHA
                 End While
 
                 'SELECCIONAR dia en calendario =======================
-                linkDia14 = ElementsByClass(_wbSat.Document, "dpDayHighlightTD")
-                If linkDia14 IsNot Nothing Then
-                    linkDia14.First.InvokeMember("click")
+                linkDia = ElementsByClass(_wbSat.Document, "dpDayHighlightTD")
+                If linkDia IsNot Nothing Then
+                    linkDia.First.InvokeMember("click")
                 End If
 
                 'espera a que se deshabilite el calendario ======================= 
