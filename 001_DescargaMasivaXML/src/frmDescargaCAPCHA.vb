@@ -223,7 +223,6 @@ Public Class frmDescargaCAPCHA
 
             If rbtFechaEmision.Checked Then
 
-                Dim flag As Boolean
                 Dim element As HtmlElement
                 Dim Fecha As Date
 
@@ -238,7 +237,6 @@ Public Class frmDescargaCAPCHA
                 'espera a que el element "TxtRfcReceptor" se habilite
 
                 While True
-                    flag = True
                     My.Application.DoEvents()
                     Dim TxtRfcReceptor = _wbSat.Document.GetElementById("ctl00_MainContent_TxtRfcReceptor")
                     If TxtRfcReceptor IsNot Nothing Then
@@ -265,7 +263,6 @@ Public Class frmDescargaCAPCHA
 
                 'espera a que se habilite el calendario ======================= 
                 While True
-                    flag = True
                     My.Application.DoEvents()
                     element = _wbSat.Document.GetElementById("datepicker")
                     If element IsNot Nothing Then
@@ -284,7 +281,6 @@ Public Class frmDescargaCAPCHA
 
                 'espera a que se deshabilite el calendario ======================= 
                 While True
-                    flag = True
                     My.Application.DoEvents()
                     element = _wbSat.Document.GetElementById("datepicker")
                     If element IsNot Nothing Then
@@ -352,7 +348,6 @@ Public Class frmDescargaCAPCHA
 
                 'espera a que se habilite el calendario ======================= 
                 While True
-                    flag = True
                     My.Application.DoEvents()
                     element = _wbSat.Document.GetElementById("datepicker")
                     If element IsNot Nothing Then
@@ -371,7 +366,6 @@ Public Class frmDescargaCAPCHA
 
                 'espera a que se deshabilite el calendario ======================= 
                 While True
-                    flag = True
                     My.Application.DoEvents()
                     element = _wbSat.Document.GetElementById("datepicker")
                     If element IsNot Nothing Then
@@ -391,7 +385,6 @@ Public Class frmDescargaCAPCHA
                 Dim count1 As Integer = 0
 
                 While True
-                    flag = True
                     My.Application.DoEvents()
 
                     Dim UpdateProgress1 = _wbSat.Document.GetElementById("ctl00_MainContent_UpdateProgress1")
@@ -432,7 +425,6 @@ Public Class frmDescargaCAPCHA
 
             If rbtFechaEmision.Checked Then
 
-                Dim flag As Boolean
 
                 'HABILITAR FECHAS 
 
@@ -445,7 +437,6 @@ Public Class frmDescargaCAPCHA
 
                 While True
 
-                    flag = True
                     My.Application.DoEvents()
 
                     Dim DdlAnio = _wbSat.Document.GetElementById("DdlAnio")
@@ -529,7 +520,6 @@ Public Class frmDescargaCAPCHA
                 Dim count1 As Integer = 0
 
                 While True
-                    flag = True
                     My.Application.DoEvents()
 
                     Dim UpdateProgress1 = _wbSat.Document.GetElementById("ctl00_MainContent_UpdateProgress1")
@@ -606,7 +596,6 @@ Public Class frmDescargaCAPCHA
             Dim count1 As Integer = 0
 
             While True
-                flag = True
                 My.Application.DoEvents()
 
                 Dim UpdateProgress1 = _wbSat.Document.GetElementById("ctl00_MainContent_UpdateProgress1")
@@ -656,7 +645,6 @@ Public Class frmDescargaCAPCHA
             Dim count1 As Integer = 0
 
             While True
-                flag = True
                 My.Application.DoEvents()
 
                 Dim UpdateProgress1 = _wbSat.Document.GetElementById("ctl00_MainContent_UpdateProgress1")
