@@ -64,7 +64,7 @@ Public Class frmDescargaCAPCHA
 
             If _wbSat.Url = New Uri("https://cfdiau.sat.gob.mx/nidp/app/ep?sid=0") Or
                _wbSat.Url = New Uri("https://portalcfdi.facturaelectronica.sat.gob.mx/") Then
-                Message(String.Format("Usuario {0} Autentificado correctamente.", el_user.ToString))
+                Message(String.Format("Usuario {0} Autentificado correctamente.", el_user))
                 PictureBoxCaptcha.Image = Nothing
                 txtCaptcha.Clear()
 
@@ -79,7 +79,7 @@ Public Class frmDescargaCAPCHA
 
             If _wbSat.Url = New Uri(
                 String.Format("https://cfdiau.sat.gob.mx/nidp/app/login?id=SATUPCFDiCon&sid=0&option=credential&sid=0&Ecom_User_ID={0}&Ecom_Password={1}&submit=Enviar&jcaptcha={2}",
-                Uri.EscapeDataString(el_user.ToString), Uri.EscapeDataString(el_pass.ToString), Uri.EscapeDataString(txtCaptcha.Text.Trim()))) Then
+                Uri.EscapeDataString(el_user), Uri.EscapeDataString(el_pass), Uri.EscapeDataString(txtCaptcha.Text.Trim()))) Then
                 txtCaptcha.Clear()
                 GetCaptcha()
             End If
@@ -92,7 +92,7 @@ Public Class frmDescargaCAPCHA
                     Next
                 End If
 
-                Message(String.Format("Solicitando datos al servicio del SAT."))
+                Message("Solicitando datos al servicio del SAT.")
 
                 Me.Cursor = Cursors.WaitCursor
 
@@ -142,7 +142,7 @@ Public Class frmDescargaCAPCHA
                     Next
                 End If
 
-                Message(String.Format("Solicitando datos al servicio del SAT."))
+                Message("Solicitando datos al servicio del SAT.")
 
                 Me.Cursor = Cursors.WaitCursor
 
@@ -192,7 +192,7 @@ Public Class frmDescargaCAPCHA
 
         For Each imgDOM As mshtml.IHTMLElement In hd.images
             Dim source As String = (imgDOM.getAttribute("src", 0)).ToString
-            source = source.ToString.Replace("data:image/jpeg;base64,", "")
+            source = source.Replace("data:image/jpeg;base64,", "")
             PictureBoxCaptcha.Image = Base64ToImagen(source)
         Next
 
@@ -201,9 +201,8 @@ Public Class frmDescargaCAPCHA
     Public Function Base64ToImagen(base64Code As String) As Image
         Dim imageBytes() As Byte = System.Convert.FromBase64String(base64Code)
         Dim ms = New MemoryStream(imageBytes, 0, imageBytes.Length)
-        Dim imagen = Image.FromStream(ms, True)
 
-        Return imagen
+        Return Image.FromStream(ms, True)
     End Function
 
     Private Sub FiltrarEMITIDOS(ByVal Anio As Integer,
@@ -582,7 +581,7 @@ Public Class frmDescargaCAPCHA
             If UUID.Length > 0 Then
                 Dim txtUUID = _wbSat.Document.GetElementById("ctl00_MainContent_TxtUUID")
                 If txtUUID IsNot Nothing Then
-                    txtUUID.SetAttribute("value", UUID.ToString.Trim())
+                    txtUUID.SetAttribute("value", UUID.Trim())
                 End If
             End If
 
@@ -631,7 +630,7 @@ Public Class frmDescargaCAPCHA
             If UUID.Length > 0 Then
                 Dim txtUUID = _wbSat.Document.GetElementById("ctl00_MainContent_TxtUUID")
                 If txtUUID IsNot Nothing Then
-                    txtUUID.SetAttribute("value", UUID.ToString.Trim())
+                    txtUUID.SetAttribute("value", UUID.Trim())
                 End If
             End If
 
@@ -718,7 +717,7 @@ Public Class frmDescargaCAPCHA
                                 DateTime.TryParse(vArrCfdiInfo(8), Fecha)
 
                                 'Directorio
-                                Dim DirectoryDS = DirSalida & el_user.ToUpper.ToString & "\" & If(rbtRecibidos.Checked, "RECIBIDOS", "EMITIDOS") & "\" & Fecha.Year.ToString("0000") & "\" & Fecha.Month.ToString("00")
+                                Dim DirectoryDS = DirSalida & el_user.ToUpper & "\" & If(rbtRecibidos.Checked, "RECIBIDOS", "EMITIDOS") & "\" & Fecha.Year.ToString("0000") & "\" & Fecha.Month.ToString("00")
 
                                 DirectoryDS = Directorio_Entrega
                                 If Not Directory.Exists(DirectoryDS) Then
@@ -789,7 +788,7 @@ Public Class frmDescargaCAPCHA
 
                 XMLDescargados += 1
                 XMLtotal += 1
-                Message(String.Format("           Descargando: " & XMLDescargados.ToString & ".-" & Uuid.ToString & ".xml__[" & Total.ToString) + "]")
+                Message(String.Format("           Descargando: " & XMLDescargados.ToString & ".-" & Uuid & ".xml__[" & Total) + "]")
 
             End If
 
@@ -832,7 +831,7 @@ Public Class frmDescargaCAPCHA
         Try
 
             Lista_CBB.Clear()
-            Message(String.Format("Cerrar sesion usuario {0}.", el_user.ToString))
+            Message(String.Format("Cerrar sesion usuario {0}.", el_user))
             My.Application.DoEvents()
             _wbSat.Navigate(New Uri("https://portalcfdi.facturaelectronica.sat.gob.mx/logout.aspx?salir=y"))
             _wbSat.Document.ExecCommand("ClearAuthenticationCache", False, Nothing)
@@ -897,7 +896,7 @@ Public Class frmDescargaCAPCHA
         Try
 
             Dim n As New Uri(String.Format("https://cfdiau.sat.gob.mx/nidp/wsfed/ep?id=SATUPCFDiCon&sid=0&option=credential&sid=0&option=credential&Ecom_User_ID={0}&Ecom_Password={1}&userCaptcha={2}&submit=Enviar",
-                Uri.EscapeDataString(el_user.ToString.ToUpper), Uri.EscapeDataString(el_pass.ToString.Trim), Uri.EscapeDataString(txtCaptcha.Text.Trim)))
+                Uri.EscapeDataString(el_user.ToUpper), Uri.EscapeDataString(el_pass.Trim), Uri.EscapeDataString(txtCaptcha.Text.Trim)))
 
             _wbSat.Navigate(n)
 
@@ -936,7 +935,6 @@ Public Class frmDescargaCAPCHA
         opfd.ShowNewFolderButton = True
         If opfd.ShowDialog = DialogResult.OK Then
             txtDirQRS.Text = opfd.SelectedPath
-            Dim carpeta As Environment.SpecialFolder = opfd.RootFolder
         End If
 
     End Sub
