@@ -41,7 +41,7 @@ Public Class frmLogin
         Parametros_Entrada = Command()
         ' Double quotes wrapping the command-line argument are removed before decoding.
         Parametros_Entrada = Quita_Caracter(Parametros_Entrada, Chr(34))
-        ' Decoding must come before Str_Rev, the reverse of the order used at 140 and 141.
+        ' Decoding must come before Str_Rev, the reverse of the order used above.
         Parametros_Entrada = DecodificaNIP_Password(Parametros_Entrada)
 
         Parametros_Entrada = Str_Rev(Parametros_Entrada)
