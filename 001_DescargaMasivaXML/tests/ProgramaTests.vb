@@ -1,7 +1,7 @@
 Public Class ProgramaTests
     Private Const Campos As String = "aaa010101aaa|clave|2026-01-01|2026-01-31|{0}|{0}|0|CIEC||||1|6.0"
 
-    ''' <summary>1.1 + 1.2: the login takes the parameters; Ingresar opens the menu with the download screen inside.</summary>
+    ''' <summary>The login takes the parameters; Ingresar opens the menu with the download screen inside.</summary>
     <Fact>
     Public Sub ParametrosCompletosLlevanAlMenu()
         Using p As Process = Iniciar(String.Format(Campos, Path.GetTempPath()))
@@ -18,7 +18,7 @@ Public Class ProgramaTests
         End Using
     End Sub
 
-    ''' <summary>1.1: with field 2 empty, activation shows the clave message once; the user then types it and goes on.</summary>
+    ''' <summary>With field 2 empty, activation shows the clave message once; the user then types it and goes on.</summary>
     <Fact>
     Public Sub SinClaveElMensajeSaleUnaVez()
         Using p As Process = Iniciar(String.Format(Campos, Path.GetTempPath()).Replace("|clave|", "||"))
@@ -40,7 +40,7 @@ Public Class ProgramaTests
         End Using
     End Sub
 
-    ''' <summary>1.1: a missing required field (the start date) shows its message and ends the program.</summary>
+    ''' <summary>A missing required field (the start date) shows its message and ends the program.</summary>
     <Fact>
     Public Sub FaltaUnParametroTerminaElPrograma()
         Using p As Process = Iniciar(String.Format(Campos, Path.GetTempPath()).Replace("|2026-01-01|", "||"))
@@ -56,7 +56,7 @@ Public Class ProgramaTests
         End Using
     End Sub
 
-    ''' <summary>1.3: the captcha the portal sends (a base64 JPEG) becomes the image shown.</summary>
+    ''' <summary>The captcha the portal sends (a base64 JPEG) becomes the image shown.</summary>
     <Fact>
     Public Sub Base64ToImagenLeeElCaptcha()
         Dim base64 As String
@@ -72,7 +72,7 @@ Public Class ProgramaTests
         End Using
     End Sub
 
-    ''' <summary>1.4: Consulta against the SatStub: a CFDI of its data is Vigente, another UUID No Encontrado.</summary>
+    ''' <summary>Consulta against the SatStub: a CFDI of its data is Vigente, another UUID No Encontrado.</summary>
     <Fact>
     Public Sub ConsultaDevuelveElEstadoDelCfdi()
         Dim libre As New TcpListener(IPAddress.Loopback, 0)
