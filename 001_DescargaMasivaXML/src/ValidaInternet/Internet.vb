@@ -15,8 +15,7 @@ Friend NotInheritable Class Internet
         Dim connectionDescription As Integer
         ' True only means Windows reports a configured connection. It does not prove a server is
         ' reachable, and the connection-type flags are discarded.
-        Dim retorno As Boolean = InternetGetConnectedState(connectionDescription, 0)
-        Return retorno
+        Return InternetGetConnectedState(connectionDescription, 0)
     End Function
 End Class
 End Namespace
