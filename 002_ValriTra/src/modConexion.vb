@@ -12,7 +12,7 @@ Module modConexion
     ''' Fills ModADOcommon.MiBaseDeDatos from modVariables according to TipoConexion. Any other
     ''' value leaves the settings as they already are.
     ''' </summary>
-    Sub IniciarlizarObjetoBaseDatos()
+    Sub InicializarObjetoBaseDatos()
 
         ' Esta es la llamada que conecta correctamente:
         If modVariables.TipoConexion = "SQLServer" Then
@@ -77,7 +77,7 @@ Module modConexion
 
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
-        IniciarlizarObjetoBaseDatos()
+        InicializarObjetoBaseDatos()
 
         Try
             If ModADOcommon.ExisteBaseDatosEnServidor(ModADOcommon.MiBaseDeDatos) Then

@@ -11,7 +11,7 @@ Public Module Programa
         modVariables.PuertoMySQL = "3306"
         modVariables.SesionMySQL = "valritra"
         modVariables.ContraseñaMySQL = "valritra"
-        modConexion.IniciarlizarObjetoBaseDatos()
+        modConexion.InicializarObjetoBaseDatos()
         Sql("DELETE FROM tb_solicitudes; DELETE FROM tb_empresas")
     End Sub
 
