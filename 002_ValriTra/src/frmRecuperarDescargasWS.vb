@@ -100,7 +100,7 @@ Public Class frmRecuperarDescargasWS
             Dim id_solicitud As String = dgvSolicitudes.Rows(dgvSolicitudes.CurrentCellAddress.Y).Cells(0).Value
             ' This is today minus 7 days: on day 10 the cut-off is day 3, and requests made on or
             ' before day 3 count as stale.
-            Dim LastDayOD_CurrentMonth As Date = DateAdd("d", -7, Date.Today)
+            Dim FechaCorte As Date = DateAdd("d", -7, Date.Today)
 
             Dim fecha_solicitud As Date = dgvSolicitudes.Rows(dgvSolicitudes.CurrentCellAddress.Y).Cells(1).Value
 
@@ -169,7 +169,7 @@ Public Class frmRecuperarDescargasWS
                 btnEliminar.PerformClick()
             End If
             ' Only while the request is still pending: a delete above clears UltimoPaqueteVerificado.
-            If fecha_solicitud <= LastDayOD_CurrentMonth And Zenvovia_STD.UltimoPaqueteVerificado = id_solicitud Then
+            If fecha_solicitud <= FechaCorte And Zenvovia_STD.UltimoPaqueteVerificado = id_solicitud Then
                 If Zenvovia_STD.Tipo_Descarga = "MANUAL" Then
                     If MessageBox.Show("La Solicitud no ha sido atendida en más de 7 días y es probable que ya no tenga respuesta por parte del SAT. ¿Desea eliminar la solicitud sin respuesta ahora? " & id_solicitud.ToString, Application.ProductName, MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.OK Then
                         btnEliminar.PerformClick()
