@@ -50,7 +50,7 @@ Public Class frmGeneraConsultaCFDIs
 
 
         ' RfCEmisor, RfCReceptor, TipoConsulta, TipoSolicitud and the dates are shared values.
-        ' Each branch sets all of them before its request because guardarSolictud reads
+        ' Each branch sets all of them before its request because guardarSolicitud reads
         ' TipoConsulta and the dates when saving.
         If CheckBoxConsultarFacturasEmitidas.Checked = True Then
 
@@ -70,7 +70,7 @@ Public Class frmGeneraConsultaCFDIs
                 ' In Visual Basic a String compared with Nothing is treated as "", so both Nothing
                 ' and an empty id count as a rejected request.
                 If UUIDSolicitudEmitidos <> Nothing Then
-                    guardarSolictud(UUIDSolicitudEmitidos)
+                    guardarSolicitud(UUIDSolicitudEmitidos)
                     frmRecuperarDescargasWS.cargarDGVSolicitudes()
 
                     ' Accepted requests are gathered into one summary that is shown only in MANUAL
@@ -104,7 +104,7 @@ Public Class frmGeneraConsultaCFDIs
                 End If
                 UUIDSolicitudEmitidos = GenerarSolicitud(pfx509Autenticado, Autorization)
                 If UUIDSolicitudEmitidos <> Nothing Then
-                    guardarSolictud(UUIDSolicitudEmitidos)
+                    guardarSolicitud(UUIDSolicitudEmitidos)
                     frmRecuperarDescargasWS.cargarDGVSolicitudes()
 
                     sConsulta = sConsulta & " Se ha recibido con éxito la solicitud METADATA EMITIDOS: " & UUIDSolicitudEmitidos & " para descargar los comprobantes" & TipoConsulta & " de la fecha " & FechaInicial & "T00:00:00" & " a la fecha" & FechaFinal & "T23:59:59" & vbCrLf
@@ -126,7 +126,7 @@ Public Class frmGeneraConsultaCFDIs
                 UUIDSolicitudRecibidos = GenerarSolicitud(pfx509Autenticado, Autorization)
 
                 If UUIDSolicitudRecibidos <> Nothing Then
-                    guardarSolictud(UUIDSolicitudRecibidos)
+                    guardarSolicitud(UUIDSolicitudRecibidos)
                     frmRecuperarDescargasWS.cargarDGVSolicitudes()
                     sConsulta = sConsulta & " Se ha recibido con éxito la solicitud CFDI RECIBIDOS: " & UUIDSolicitudRecibidos & " para descargar los comprobantes" & TipoConsulta & " de la fecha " & FechaInicial & "T00:00:00" & " a la fecha" & FechaFinal & "T23:59:59" & vbCrLf
                 Else
@@ -157,7 +157,7 @@ Public Class frmGeneraConsultaCFDIs
                 UUIDSolicitudRecibidos = GenerarSolicitud(pfx509Autenticado, Autorization)
 
                 If UUIDSolicitudRecibidos <> Nothing Then
-                    guardarSolictud(UUIDSolicitudRecibidos)
+                    guardarSolicitud(UUIDSolicitudRecibidos)
                     frmRecuperarDescargasWS.cargarDGVSolicitudes()
                     sConsulta = sConsulta & " Se ha recibido con éxito la solicitud METADATA RECIBIDOS: " & UUIDSolicitudRecibidos & " para descargar los comprobantes" & TipoConsulta & " de la fecha " & FechaInicial & "T00:00:00" & " a la fecha" & FechaFinal & "T23:59:59" & vbCrLf
                 Else
@@ -185,7 +185,7 @@ Public Class frmGeneraConsultaCFDIs
     ''' Nothing is saved when ConexionConServidor returns False, and errors are shown rather than
     ''' raised, so the caller still reports the request as received.
     ''' </summary>
-    Private Sub guardarSolictud(UUIDSolicitud As String)
+    Private Sub guardarSolicitud(UUIDSolicitud As String)
         Dim sConsulta As String
         Try
             If ConexionConServidor() = True Then
