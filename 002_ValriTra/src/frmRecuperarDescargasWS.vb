@@ -31,7 +31,7 @@ Public Class frmRecuperarDescargasWS
 
             formatDGV(Me.dgvSolicitudes)
 
-            RederColums()
+            RenderColumns()
 
             ' Grid column indexes 0 to 8 follow the designer order Column1 to Column9. Reordering
             ' either side breaks the mapping.
@@ -65,7 +65,7 @@ Public Class frmRecuperarDescargasWS
         End Try
     End Sub
 
-    Private Sub RederColums()
+    Private Sub RenderColumns()
         ' Clears existing rows so a reload after a deletion does not duplicate them.
         dgvSolicitudes.Rows.Clear()
         Me.dgvSolicitudes.AutoGenerateColumns = False
