@@ -19,21 +19,21 @@ Module modFunciones
     ''' <summary>
     ''' Send gets no authorization because no token exists yet at this step.
     ''' </summary>
-    Public Function ObtenerToken(certifcate As X509Certificate2) As String
+    Public Function ObtenerToken(certificate As X509Certificate2) As String
 
         Dim authentication As New Autenticacion
-        Dim generate As String = authentication.Generate(certifcate)
+        Dim generate As String = authentication.Generate(certificate)
         Return authentication.Send(Nothing)
     End Function
 
     ''' <summary>
     ''' The request parameters come from modVariables, so they must be set before this call.
     ''' </summary>
-    Public Function GenerarSolicitud(certifcate As X509Certificate2, autorization As String) As String
+    Public Function GenerarSolicitud(certificate As X509Certificate2, autorization As String) As String
 
-        Dim authentication As New Solicitud
+        Dim solicitud As New Solicitud
 
-        Dim generate As String = authentication.Generate(certifcate,
+        Dim generate As String = solicitud.Generate(certificate,
                                                               modVariables.TipoSolicitud,
                                                               modVariables.RfCEmisor,
                                                               modVariables.RfCReceptor,
@@ -44,26 +44,26 @@ Module modFunciones
                                                               modVariables.FechaFinal,
                                                               "")
 
-        Return authentication.Send(autorization)
+        Return solicitud.Send(autorization)
 
     End Function
 
-    Public Function VerificarSolicitud(certifcate As X509Certificate2, autorization As String, idSolicitud As String) As String
+    Public Function VerificarSolicitud(certificate As X509Certificate2, autorization As String, idSolicitud As String) As String
 
         Dim verifSolicitud As New VerificaSolicitud
 
-        Dim generate As String = verifSolicitud.Generate(certifcate, modVariables.RFCAutenticado, idSolicitud)
+        Dim generate As String = verifSolicitud.Generate(certificate, modVariables.RFCAutenticado, idSolicitud)
 
         Return verifSolicitud.Send(autorization)
 
     End Function
 
 
-    Public Function DescargarSolicitud(certifcate As X509Certificate2, autorization As String, idPaquete As String) As String
+    Public Function DescargarSolicitud(certificate As X509Certificate2, autorization As String, idPaquete As String) As String
 
         Dim descargar As New DescargarSolicitud
 
-        Dim generate As String = descargar.Generate(certifcate, modVariables.RFCAutenticado, idPaquete)
+        Dim generate As String = descargar.Generate(certificate, modVariables.RFCAutenticado, idPaquete)
 
         Return descargar.Send(autorization)
 
