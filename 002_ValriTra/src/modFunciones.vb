@@ -22,7 +22,7 @@ Module modFunciones
     Public Function ObtenerToken(certificate As X509Certificate2) As String
 
         Dim authentication As New Autenticacion
-        Dim generate As String = authentication.Generate(certificate)
+        authentication.Generate(certificate)
         Return authentication.Send(Nothing)
     End Function
 
@@ -33,16 +33,16 @@ Module modFunciones
 
         Dim solicitud As New Solicitud
 
-        Dim generate As String = solicitud.Generate(certificate,
-                                                              modVariables.TipoSolicitud,
-                                                              modVariables.RfCEmisor,
-                                                              modVariables.RfCReceptor,
-                                                              modVariables.RFCAutenticado,
-                                                              modVariables.TipoConsulta,
-                                                              "",
-                                                              modVariables.FechaInicial,
-                                                              modVariables.FechaFinal,
-                                                              "")
+        solicitud.Generate(certificate,
+                           modVariables.TipoSolicitud,
+                           modVariables.RfCEmisor,
+                           modVariables.RfCReceptor,
+                           modVariables.RFCAutenticado,
+                           modVariables.TipoConsulta,
+                           "",
+                           modVariables.FechaInicial,
+                           modVariables.FechaFinal,
+                           "")
 
         Return solicitud.Send(autorization)
 
@@ -52,7 +52,7 @@ Module modFunciones
 
         Dim verifSolicitud As New VerificaSolicitud
 
-        Dim generate As String = verifSolicitud.Generate(certificate, modVariables.RFCAutenticado, idSolicitud)
+        verifSolicitud.Generate(certificate, modVariables.RFCAutenticado, idSolicitud)
 
         Return verifSolicitud.Send(autorization)
 
@@ -63,7 +63,7 @@ Module modFunciones
 
         Dim descargar As New DescargarSolicitud
 
-        Dim generate As String = descargar.Generate(certificate, modVariables.RFCAutenticado, idPaquete)
+        descargar.Generate(certificate, modVariables.RFCAutenticado, idPaquete)
 
         Return descargar.Send(autorization)
 
