@@ -75,11 +75,9 @@ Module modFunciones
     ''' row stays unmarked. File.Create overwrites an earlier zip with the same idPaquete.
     ''' </summary>
     Public Sub GuardarSolicitud(idPaquete As String, descargaResponse As String)
-        Dim APPpath = Application.StartupPath & "/Peticiones/"
-        APPpath = Zenvovia_STD.Directorio_Entrega & Path.DirectorySeparatorChar
+        Dim APPpath = Zenvovia_STD.Directorio_Entrega & Path.DirectorySeparatorChar
 
-        Dim base64string As String = descargaResponse
-        Dim bytes() = Convert.FromBase64String(base64string)
+        Dim bytes() = Convert.FromBase64String(descargaResponse)
         Directory.CreateDirectory(APPpath)
         Using fileStream As FileStream = File.Create(APPpath & idPaquete & ".zip", bytes.Length)
             fileStream.Write(bytes, 0, bytes.Length)
