@@ -75,11 +75,11 @@ Module modFunciones
     ''' row stays unmarked. File.Create overwrites an earlier zip with the same idPaquete.
     ''' </summary>
     Public Sub GuardarSolicitud(idPaquete As String, descargaResponse As String)
-        Dim APPpath = Zenvovia_STD.Directorio_Entrega & Path.DirectorySeparatorChar
+        Dim DirEntrega = Zenvovia_STD.Directorio_Entrega & Path.DirectorySeparatorChar
 
         Dim bytes() = Convert.FromBase64String(descargaResponse)
-        Directory.CreateDirectory(APPpath)
-        Using fileStream As FileStream = File.Create(APPpath & idPaquete & ".zip", bytes.Length)
+        Directory.CreateDirectory(DirEntrega)
+        Using fileStream As FileStream = File.Create(DirEntrega & idPaquete & ".zip", bytes.Length)
             fileStream.Write(bytes, 0, bytes.Length)
         End Using
 
