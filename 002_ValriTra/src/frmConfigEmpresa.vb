@@ -108,8 +108,7 @@ Public Class frmConfigEmpresa
 
         Try
             If ValidarCSD(DirCSD, DirKEY, txtPassKey.Text) Then
-                Dim nameFilepfx As String = DirPFX
-                pfxB64 = FileToBase64(nameFilepfx)
+                pfxB64 = FileToBase64(DirPFX)
             Else
                 Exit Sub
             End If

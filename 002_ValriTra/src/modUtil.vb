@@ -50,8 +50,7 @@ Module modUtil
     Public Function FileToBase64(File As String) As String
         Try
             Dim binaryData As Byte() = System.IO.File.ReadAllBytes(File)
-            Dim base64String As String = System.Convert.ToBase64String(binaryData)
-            Return base64String
+            Return System.Convert.ToBase64String(binaryData)
         Catch ex As Exception
             Return Nothing
         End Try

@@ -242,9 +242,7 @@ Public Class VerificaSolicitud
             ' 3,Terminada,msg,10,5000,Solicitud recibida con éxito, followed by the package IDs. A
             ' comma inside the message shifts every later field for a caller that splits on
             ' commas.
-            Dim MensajesResultado = (Estado_Solicitud & "," & EstadoSolDes & "," & msjM & "," & numCfdis & "," & CodEstadoSolicitud & "," & Estado & "," & res)
-
-            Return MensajesResultado
+            Return Estado_Solicitud & "," & EstadoSolDes & "," & msjM & "," & numCfdis & "," & CodEstadoSolicitud & "," & Estado & "," & res
 
         Catch ex As Exception
             ' Only the message text is kept; the original exception type and stack trace are lost.
