@@ -37,13 +37,13 @@ Public Class frmGeneraConsultaCFDIs
         Autorization = String.Format("WRAP access_token=""{0}""", HttpUtility.UrlDecode(TOKEN))
         ' "{0:00}" pads month and day to two digits, so 5 March 2024 becomes "2024-03-05". Years
         ' keep their four digits.
-        Dim Anio1 As String = String.Format("{0:00}", Convert.ToInt32(dtpInicial.Value.Year))
-        Dim Mes1 As String = String.Format("{0:00}", Convert.ToInt32(dtpInicial.Value.Month))
-        Dim Dia1 As String = String.Format("{0:00}", Convert.ToInt32(dtpInicial.Value.Day))
+        Dim Anio1 As String = String.Format("{0:00}", dtpInicial.Value.Year)
+        Dim Mes1 As String = String.Format("{0:00}", dtpInicial.Value.Month)
+        Dim Dia1 As String = String.Format("{0:00}", dtpInicial.Value.Day)
 
-        Dim Anio2 As String = String.Format("{0:00}", Convert.ToInt32(dtpFinal.Value.Year))
-        Dim Mes2 As String = String.Format("{0:00}", Convert.ToInt32(dtpFinal.Value.Month))
-        Dim Dia2 As String = String.Format("{0:00}", Convert.ToInt32(dtpFinal.Value.Day))
+        Dim Anio2 As String = String.Format("{0:00}", dtpFinal.Value.Year)
+        Dim Mes2 As String = String.Format("{0:00}", dtpFinal.Value.Month)
+        Dim Dia2 As String = String.Format("{0:00}", dtpFinal.Value.Day)
 
         FechaInicial = Anio1 + "-" + Mes1 + "-" + Dia1
         FechaFinal = Anio2 + "-" + Mes2 + "-" + Dia2

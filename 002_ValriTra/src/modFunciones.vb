@@ -116,7 +116,7 @@ Module modFunciones
 
             sSQL = "UPDATE tb_solicitudes "
             ' Concatenating a Boolean gives the text "True".
-            sSQL &= "SET descargado=" & CBool(True) & " "
+            sSQL &= "SET descargado=" & True & " "
             sSQL &= "WHERE id_solicitud=" & ModADOcommon.Comillas(uuidSolicitud)
 
             ModADOcommon.BDDExecuteNonQuery(sSQL, MiBaseDeDatos)

@@ -102,7 +102,7 @@ Module modUtil
             DataGrid.DefaultCellStyle.SelectionBackColor = Color.Silver
             DataGrid.DefaultCellStyle.SelectionForeColor = Color.FromArgb(84, 84, 84)
 
-            DataGrid.RowTemplate.Height = "24"
+            DataGrid.RowTemplate.Height = 24
             DataGrid.BackgroundColor = Color.White
         Catch ex As Exception
             ' Errors are shown, not rethrown, so the caller cannot tell whether the styling was
