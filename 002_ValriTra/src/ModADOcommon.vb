@@ -792,12 +792,12 @@ Module ModADOcommon
                     If itemKey.StartsWith("MSSQL.") Then
                         strMSSQL(i) = itemKey
 
-                        Using regKey1 As RegistryKey = RegSQL.OpenSubKey(itemKey.ToString, False)
+                        Using regKey1 As RegistryKey = RegSQL.OpenSubKey(itemKey, False)
                             ' The default value of each MSSQL.x key is stored as the instance
                             ' name.
                             strInstanceArray(i) = regKey1.GetValue("")
                         End Using
-                        Using regKey2 As RegistryKey = RegSQL.OpenSubKey(itemKey.ToString & "\Setup\", False)
+                        Using regKey2 As RegistryKey = RegSQL.OpenSubKey(itemKey & "\Setup\", False)
                             strEditionArray(i) = regKey2.GetValue("Edition")
                             strVersionArray(i) = regKey2.GetValue("Version")
                         End Using

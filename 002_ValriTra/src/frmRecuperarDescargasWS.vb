@@ -200,9 +200,9 @@ Public Class frmRecuperarDescargasWS
 
             ' Writes to the currently selected row, so that row must still be the one for
             ' uuidSolicitud.
-            dgvSolicitudes.Rows(dgvSolicitudes.CurrentCellAddress.Y).Cells(5).Value = Verificacion(3).ToString
-            dgvSolicitudes.Rows(dgvSolicitudes.CurrentCellAddress.Y).Cells(6).Value = Verificacion(1).ToString
-            dgvSolicitudes.Rows(dgvSolicitudes.CurrentCellAddress.Y).Cells(7).Value = Verificacion(2).ToString
+            dgvSolicitudes.Rows(dgvSolicitudes.CurrentCellAddress.Y).Cells(5).Value = Verificacion(3)
+            dgvSolicitudes.Rows(dgvSolicitudes.CurrentCellAddress.Y).Cells(6).Value = Verificacion(1)
+            dgvSolicitudes.Rows(dgvSolicitudes.CurrentCellAddress.Y).Cells(7).Value = Verificacion(2)
 
             If Verificacion(4) = "5004" Then
                 MessageBox.Show(Verificacion(5) & " " & uuidSolicitud, APPname, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -231,18 +231,18 @@ Public Class frmRecuperarDescargasWS
             ' The request is re-verified first, and the selected package is downloaded only when
             ' status code field 4 is "5000". Download results are code, message and zip content at
             ' indexes 0 to 2.
-            If Verificacion(4).ToString() = "5000" Then
+            If Verificacion(4) = "5000" Then
                 Dim result2 As String = DescargarSolicitud(pfx509Autenticado, Autorization, idPaquete)
                 Dim verificacionDescarga() As String = Nothing
                 verificacionDescarga = result2.Split(",")
 
-                If verificacionDescarga(0).ToString() = "5000" Then
+                If verificacionDescarga(0) = "5000" Then
                     Dim archivoZip As String = verificacionDescarga(2)
 
                     GuardarSolicitud(idPaquete, archivoZip)
 
                 Else
-                    MessageBox.Show(verificacionDescarga(1).ToString())
+                    MessageBox.Show(verificacionDescarga(1))
                 End If
             Else
                 MessageBox.Show("No existen Paquetes por descargar.")
@@ -347,7 +347,7 @@ Public Class frmRecuperarDescargasWS
                 Dim verificacionDescarga() As String = Nothing
                 verificacionDescarga = result2.Split(",")
 
-                If verificacionDescarga(0).ToString() = "5000" Then
+                If verificacionDescarga(0) = "5000" Then
                     Dim archivoZip As String = verificacionDescarga(2)
                     GuardarSolicitud(idPaquete, archivoZip)
 
@@ -355,8 +355,8 @@ Public Class frmRecuperarDescargasWS
                     Zenvovia_STD.UltimoPaqueteDescargado = Zenvovia_STD.UltimoPaqueteVerificado
 
                 Else
-                    DgvPaquetes.Rows(i).Cells(2).Value = verificacionDescarga(1).ToString
-                    Zenvovia_STD.EstadoDescarga = verificacionDescarga(1).ToString
+                    DgvPaquetes.Rows(i).Cells(2).Value = verificacionDescarga(1)
+                    Zenvovia_STD.EstadoDescarga = verificacionDescarga(1)
                     ErrorDescarga = ErrorDescarga + 1
                 End If
             End If

@@ -24,14 +24,14 @@ Module modConexion
                     If modVariables.AutentificacionSQL.ToLower.EndsWith("sql server") Then
                         .Autenticacion = ModADOcommon.sSQLServerAutenticacion.SQLServer
                         With .CredencialesInicioSesion
-                            .InicioSesion = modVariables.SesionSQL.ToString.Trim
-                            .Contraseña = modVariables.ContraseñaSQL.ToString.Trim
+                            .InicioSesion = modVariables.SesionSQL.Trim
+                            .Contraseña = modVariables.ContraseñaSQL.Trim
 
                         End With
                     Else
                         .Autenticacion = ModADOcommon.sSQLServerAutenticacion.Windows
                     End If
-                    .Servidor = modVariables.ServidorSQL.ToString.Trim
+                    .Servidor = modVariables.ServidorSQL.Trim
                     .NombreCatalogo = "valritra"
                 End With
             End With
@@ -39,18 +39,18 @@ Module modConexion
             With ModADOcommon.MiBaseDeDatos
                 .TipoAcesso = ModADOcommon.eTipoBDD.MySQL
                 With .SettingsMySql
-                    .Servidor = modVariables.ServidorMySQL.ToString.Trim
+                    .Servidor = modVariables.ServidorMySQL.Trim
                     .NombreCatalogo = "valritra"
                     With .CredencialesInicioSesion
-                        .Contraseña = modVariables.ContraseñaMySQL.ToString.Trim
-                        .InicioSesion = modVariables.SesionMySQL.ToString.Trim
+                        .Contraseña = modVariables.ContraseñaMySQL.Trim
+                        .InicioSesion = modVariables.SesionMySQL.Trim
                         ' An empty or non-numeric port falls back to 3306, the usual MySQL port.
-                        If modVariables.PuertoMySQL.ToString.Trim = "" Then
+                        If modVariables.PuertoMySQL.Trim = "" Then
                             .Puerto = 3306
-                        ElseIf Not IsNumeric(modVariables.PuertoMySQL.ToString.Trim) Then
+                        ElseIf Not IsNumeric(modVariables.PuertoMySQL.Trim) Then
                             .Puerto = 3306
                         Else
-                            .Puerto = CInt(modVariables.PuertoMySQL.ToString.Trim)
+                            .Puerto = CInt(modVariables.PuertoMySQL.Trim)
                         End If
                     End With
                 End With

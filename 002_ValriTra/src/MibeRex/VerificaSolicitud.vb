@@ -191,9 +191,9 @@ Public Class VerificaSolicitud
                                                 ' modVariables.IdPaquetesArrayList. This method
                                                 ' never clears the list, so repeated calls
                                                 ' accumulate entries, including duplicates.
-                                                modVariables.IdPaquetesArrayList.Add(Result.ChildNodes.Item(i).InnerText.ToString)
-                                                IDP = If(IDP Is Nothing, "", IDP & ",") & Result.ChildNodes.Item(i).InnerText.ToString
-                                                Console.WriteLine(Result.ChildNodes.Item(i).InnerText.ToString)
+                                                modVariables.IdPaquetesArrayList.Add(Result.ChildNodes.Item(i).InnerText)
+                                                IDP = If(IDP Is Nothing, "", IDP & ",") & Result.ChildNodes.Item(i).InnerText
+                                                Console.WriteLine(Result.ChildNodes.Item(i).InnerText)
                                             Next
                                         End If
                                     End If
