@@ -32,7 +32,7 @@ Module modConexion
                         .Autenticacion = ModADOcommon.sSQLServerAutenticacion.Windows
                     End If
                     .Servidor = modVariables.ServidorSQL.Trim
-                    .NombreCatalogo = "valritra"
+                    .NombreCatalogo = modVariables.NOMBRE_BASEDATOS
                 End With
             End With
         ElseIf modVariables.TipoConexion = "MySQL" Then
@@ -40,7 +40,7 @@ Module modConexion
                 .TipoAcesso = ModADOcommon.eTipoBDD.MySQL
                 With .SettingsMySql
                     .Servidor = modVariables.ServidorMySQL.Trim
-                    .NombreCatalogo = "valritra"
+                    .NombreCatalogo = modVariables.NOMBRE_BASEDATOS
                     With .CredencialesInicioSesion
                         .Contraseña = modVariables.ContraseñaMySQL.Trim
                         .InicioSesion = modVariables.SesionMySQL.Trim
