@@ -52,12 +52,12 @@ Public Class UtilsWsSat
         End If
 
         'Obtener el RFC y el Nombre del Certificado
-        Dim X509Issuer As String = Cert.SubjectDN
+        Dim X509Subject As String = Cert.SubjectDN
 
         If (Cert.SubjectOU = "") Then
-            If (X509Issuer <> String.Empty) Then
-                If X509Issuer IsNot Nothing Then
-                    Dim partes As String() = X509Issuer.Split(New Char() {","c}, 7)
+            If (X509Subject <> String.Empty) Then
+                If X509Subject IsNot Nothing Then
+                    Dim partes As String() = X509Subject.Split(New Char() {","c}, 7)
                 End If
             End If
         End If
