@@ -10,7 +10,7 @@ Public Class frmConfigEmpresa
     Private ReadOnly Utils As New UtilsWsSat
     Private DataSet As DataSet
 
-    Private Sub frmDetalleEmpresa_Load(sender As Object, e As EventArgs) _
+    Private Sub frmConfigEmpresa_Load(sender As Object, e As EventArgs) _
         Handles MyBase.Load
         If ConexionConServidor() = True Then
             LimpiarCajas(Me.Controls)
