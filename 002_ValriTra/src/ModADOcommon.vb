@@ -123,9 +123,8 @@ Module ModADOcommon
 
     End Function
     Private Function InitConnectionString_MySQL(ByVal ServerName As String, ByVal Schema As String, Optional ByVal IDsesion As String = "", Optional ByVal Password As String = "", Optional ByVal Port As Integer = 3306) As String
-        ' IsNothing on an Integer is always False, so only a zero port, as in an unset structure,
-        ' falls back to 3306.
-        If IsNothing(Port) Or Port = 0 Then
+        ' A zero port, as in an unset structure, falls back to 3306.
+        If Port = 0 Then
             Port = 3306
         End If
 
